@@ -1,0 +1,85 @@
+Imports cyrevan.script.common
+
+''' <summary>
+''' MEF exports this class as an IElementResolver; without the attribute, composition never
+''' finds it.
+''' </summary>
+<System.ComponentModel.Composition.Export(GetType(IElementResolver))> _
+    Public Class FrequencyResolver : Inherits AbstractPhotoshopResolver
+
+
+    Protected Overrides Sub InitializeMetadata()
+
+        Dim bitmapConversionAction = New action_bitmapconversionoptions_frequency(Nothing)
+        _actions.Add(bitmapConversionAction)
+
+    End Sub
+
+    Public Overrides ReadOnly Property Name As String
+        Get
+            Return "Frequency"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property SubjectTypeIds As String
+        Get
+            Return String.Join(",", {PhotoshopBitmapConversionOptionsType.Id})
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ResultTypeIds As String
+        Get
+            ' The value is wrapped as DoubleType, not IntegerType, and this id has to say the
+            ' same.
+            Return String.Join(",", {DoubleType.Id})
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property Id As String
+        Get
+            Return "photoshop.frequency"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property TypeId As String
+        Get
+            Return Id
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ImageKeys As String
+        Get
+            Return "frequency"
+        End Get
+    End Property
+
+    Public Class action_bitmapconversionoptions_frequency
+        Inherits ElementResolverAction
+
+        Public Sub New(attributes As ResolverActionAttributes)
+            MyBase.New("bitmapconversionoptions", attributes, PhotoshopBitmapConversionOptionsType.Id, DoubleType.Id)
+        End Sub
+
+        Public Overrides Function CanHandle(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Boolean
+            ' This assumes accessor.prev and its result are set; a Nothing there throws
+            ' NullReferenceException.
+            If accessor.prev.result.TypeId = PhotoshopBitmapConversionOptionsType.Id Then
+                Return True
+            Else
+                Return False
+            End If
+        End Function
+
+        Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
+            Dim prevObj As Object = accessor.prev.result.Obj
+            ' This read is late-bound, so a missing Frequency member fails only at run time.
+            Dim psObj = prevObj.Frequency
+            accessor.result = DoubleType.Result(psObj)
+            ' This is not reached if the wrap throws, so resolved keeps its earlier value.
+            accessor.resolved = True
+            Return accessor.result
+        End Function
+    End Class
+
+
+End Class

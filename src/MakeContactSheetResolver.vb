@@ -1,0 +1,83 @@
+Imports System
+Imports cyrevan.script.common
+
+''' <summary>
+''' MEF discovers this class through the IElementResolver export. Without the attribute the
+''' command is never offered to scripts.
+''' </summary>
+<System.ComponentModel.Composition.Export(GetType(IElementResolver))> _
+Public Class MakeContactSheetResolver
+    Inherits AbstractPhotoshopResolver
+
+    Protected Overloads Overrides Sub InitializeMetadata()
+        Dim _action As New action_application_makecontactsheet(ResolverActionAttributes.None)
+
+        ' Parameters are positional. The first one added is read back as param1 in Execute and
+        ' the second as param2, so this order must match Execute.
+        Dim param_InputFiles As New ElementResolverParameter("InputFiles", ObjectType.Id, False)
+        _action.Add(param_InputFiles)
+        Dim param_Options As New ElementResolverParameter("Options", ObjectType.Id, False)
+        _action.Add(param_Options)
+        _actions.Add(_action)
+    End Sub
+    Public Overloads Overrides ReadOnly Property Name() As String
+        Get
+            Return "MakeContactSheet"
+        End Get
+    End Property
+    Public Overloads Overrides ReadOnly Property SubjectTypeIds() As String
+        Get
+            Return PhotoshopApplicationType.Id
+        End Get
+    End Property
+    Public Overloads Overrides ReadOnly Property ResultTypeIds() As String
+        Get
+            Return StringType.Id
+        End Get
+    End Property
+    Public Overloads Shared ReadOnly Property Id() As String
+        Get
+            Return "photoshop.makecontactsheet"
+        End Get
+    End Property
+    Public Overloads Overrides ReadOnly Property TypeId() As String
+        Get
+            Return Id
+        End Get
+    End Property
+    Public Overloads Overrides ReadOnly Property ImageKeys() As String
+        Get
+            Return "makecontactsheet"
+        End Get
+    End Property
+
+    Public Class action_application_makecontactsheet
+        Inherits ElementResolverAction
+
+        Public Sub New(ByVal attributes As ResolverActionAttributes)
+            MyBase.New("application", attributes, PhotoshopApplicationType.Id, StringType.Id)
+        End Sub
+        Public Overrides Function CanHandle(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Boolean
+            ' Only an application result from the previous step can be the target. Any other
+            ' type falls through to False.
+            If accessor.prev.result.TypeId = PhotoshopApplicationType.Id Then Return True
+            Return False
+        End Function
+        Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
+
+            ' Both values are declared ObjectType but are forwarded as strings once their
+            ' quotes are stripped.
+            Dim inputfiles As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim options As String = ScriptUtils.UndoubleQuotes(accessor.param2)
+
+            Dim self As Object = accessor.prev.result.Obj
+            ' This is a late-bound call on Object, so a target without MakeContactSheet fails
+            ' at run time, not at compile time.
+            Dim resultObject = self.MakeContactSheet(inputfiles, options)
+            ' The value is wrapped as StringType to match ResultTypeIds.
+            accessor.result = StringType.Result(resultObject)
+            accessor.resolved = True
+            Return accessor.result
+        End Function
+    End Class
+End Class

@@ -1,0 +1,89 @@
+Imports System.ComponentModel.Composition
+Imports cyrevan.script.common
+
+''' <summary>
+''' MEF picks this class up through the export as an IElementResolver. It publishes the
+''' offset-undefined-areas group that the member constants hang off.
+''' </summary>
+<Export(GetType(IElementResolver))> _
+Public Class PsOffsetUndefinedAreasResolver
+    Inherits AbstractPhotoshopResolver
+
+#Region "actions"
+    ''' <summary>
+    ''' The only action. On a Photoshop subject with no arguments it yields the group object.
+    ''' </summary>
+    Public Class action_noparam
+        Inherits ElementResolverAction
+
+        Public Sub New(ByVal attributes As ResolverActionAttributes)
+            MyBase.New("noparam", attributes, PhotoshopType.Id, PhotoshopPsOffsetUndefinedAreasType.Id)
+        End Sub
+
+        Public Overrides Function CanHandle(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Boolean
+            ' Any call with arguments is declined, so the name resolves only when written bare.
+            If accessor.Has0Params Then
+                Return True
+            End If
+            Return False
+        End Function
+
+        Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
+            ' The result holds no value, only the group type id. Member lookups such as
+            ' psOffsetWrapAround match on that id as their subject.
+            Dim res As New Result
+            res.TypeId = PhotoshopPsOffsetUndefinedAreasType.Id
+            accessor.result = res
+            accessor.resolved = True
+            Return accessor.result
+        End Function
+    End Class
+#End Region
+
+    Protected Overrides Sub InitializeMetadata()
+        ' Registered with None, whereas every member value of this group registers with Constant.
+        Dim action As New action_noparam(ResolverActionAttributes.None)
+        _actions.Add(action)
+
+    End Sub
+
+    ' psOffsetUndefinedAreas(subject)
+    Public Overrides ReadOnly Property Name As String
+        Get
+            Return "PsOffsetUndefinedAreas"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ResultTypeIds As String
+        Get
+            Return PhotoshopPsOffsetUndefinedAreasType.Id
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property SubjectTypeIds As String
+        Get
+            Return PhotoshopType.Id
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property Id As String
+        Get
+            ' Member ids extend this id with their lowercase name, e.g.
+            ' "photoshop.psoffsetundefinedareas.psoffsetwraparound".
+            Return "photoshop.psoffsetundefinedareas"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property TypeId As String
+        Get
+            Return Id
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ImageKeys As String
+        Get
+            Return "psoffsetundefinedareas"
+        End Get
+    End Property
+
+End Class

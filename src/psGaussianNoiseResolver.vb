@@ -1,0 +1,79 @@
+Imports System.ComponentModel.Composition
+Imports cyrevan.script.common
+
+''' <summary>
+''' Exported to MEF as an IElementResolver. It resolves psGaussianNoise on a noise-distribution
+''' group to the integer 2.
+''' </summary>
+<Export(GetType(IElementResolver))> _
+Public Class psGaussianNoiseResolver
+    Inherits AbstractPhotoshopResolver
+
+    Public Class action_noparam
+        Inherits ElementResolverAction
+
+        Public Sub New(ByVal attributes As ResolverActionAttributes)
+            ' Subject is the noise-distribution group and result is an integer. Both must agree
+            ' with SubjectTypeIds and ResultTypeIds below.
+            MyBase.New("noparam", attributes, PhotoshopPsNoiseDistributionType.Id, IntegerType.Id)
+        End Sub
+
+        Public Overrides Function CanHandle(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Boolean
+            ' Only a bare name matches; passing arguments makes this action decline.
+            If accessor.Has0Params Then
+                Return True
+            End If
+            Return False
+        End Function
+
+        Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
+            ' Returned unchanged to scripts. psUniformNoise in the same group returns 1, so the
+            ' two values must differ.
+            accessor.result = IntegerType.Result(2)
+            accessor.resolved = True
+            Return accessor.result
+        End Function
+    End Class
+
+    Protected Overrides Sub InitializeMetadata()
+        Dim action As New action_noparam(ResolverActionAttributes.Constant)
+        _actions.Add(action)
+    End Sub
+
+    Public Overrides ReadOnly Property Name As String
+        Get
+            Return "psGaussianNoise"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ResultTypeIds As String
+        Get
+            Return IntegerType.Id
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property SubjectTypeIds As String
+        Get
+            Return PhotoshopPsNoiseDistributionType.Id
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property Id As String
+        Get
+            ' The group id "photoshop.psnoisedistribution" followed by the lowercase member name.
+            Return "photoshop.psnoisedistribution.psgaussiannoise"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property TypeId As String
+        Get
+            Return Id
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ImageKeys As String
+        Get
+            Return "constant"
+        End Get
+    End Property
+End Class

@@ -1,0 +1,86 @@
+Imports cyrevan
+Imports cyrevan.script
+Imports cyrevan.script.common
+Imports cyrevan.script.photoshop.types
+Imports System.ComponentModel.Composition
+
+''' <summary>
+''' MEF export. Without it this mode constant is never composed.
+''' </summary>
+<Export(GetType(IElementResolver))>
+Public Class psMultiChannelResolver
+	Inherits AbstractPhotoshopResolver
+
+	Protected Overrides Sub InitializeMetadata()
+		' The value 128 matches the other constant resolvers, while group resolvers use 0
+		' instead.
+		Dim action = New action_noparam(128)
+		_actions.Add(action)
+	End Sub
+	Public Overrides ReadOnly Property Name As String
+		Get
+			Return "psMultiChannel"
+		End Get
+	End Property
+
+
+	Public Overrides ReadOnly Property ResultTypeIds As String
+		Get
+			Return IntegerType.Id
+		End Get
+	End Property
+
+	''' <summary>
+	''' The subject is the document-mode group, so this name is tied to PsDocumentModeResolver's
+	''' result type.
+	''' </summary>
+	Public Overrides ReadOnly Property SubjectTypeIds As String
+		Get
+			Return PhotoshopPsDocumentModeType.Id
+		End Get
+	End Property
+
+	Public Shared ReadOnly Property Id As String
+		Get
+			Return "photoshop.psdocumentmode.psmultichannel"
+		End Get
+	End Property
+
+	Public Overrides ReadOnly Property TypeId As String
+		Get
+			Return Id
+		End Get
+	End Property
+
+	Public Overrides ReadOnly Property ImageKeys As String
+		Get
+			Return "constant"
+		End Get
+	End Property
+
+
+	Public Class action_noparam
+		Inherits ElementResolverAction
+		Public Sub New(attributes As ResolverActionAttributes)
+			MyBase.New("noparam", attributes, PhotoshopPsDocumentModeType.Id, IntegerType.Id)
+		End Sub
+		Public Overrides Function CanHandle(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Boolean
+			If accessor.Has0Params = True Then
+				' Return True means this action wants to handle this request.
+				Return True
+			End If
+			Return False
+		End Function
+
+		Public Overrides Function Execute(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Object
+			' The value 7 lies between psIndexedColor 6 and psDuotone 8, and no other mode may
+			' share it.
+			Dim result As Result = IntegerType.Result(7)
+			accessor.result = result
+			accessor.resolved = True
+			Return accessor.result
+		End Function
+
+	End Class
+
+End Class

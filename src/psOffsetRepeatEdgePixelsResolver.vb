@@ -1,0 +1,80 @@
+Imports System.ComponentModel.Composition
+Imports cyrevan.script.common
+
+''' <summary>
+''' Exported to MEF as an IElementResolver. It resolves psOffsetRepeatEdgePixels on an
+''' offset-undefined-areas group to the integer 3.
+''' </summary>
+<Export(GetType(IElementResolver))> _
+Public Class psOffsetRepeatEdgePixelsResolver
+    Inherits AbstractPhotoshopResolver
+
+    Public Class action_noparam
+        Inherits ElementResolverAction
+
+        Public Sub New(ByVal attributes As ResolverActionAttributes)
+            ' Subject is the offset-undefined-areas group and result is an integer. Both must
+            ' agree with SubjectTypeIds and ResultTypeIds below.
+            MyBase.New("noparam", attributes, PhotoshopPsOffsetUndefinedAreasType.Id, IntegerType.Id)
+        End Sub
+
+        Public Overrides Function CanHandle(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Boolean
+            ' Declines any call that carries arguments, so only the bare name resolves.
+            If accessor.Has0Params Then
+                Return True
+            End If
+            Return False
+        End Function
+
+        Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
+            ' Returned unchanged. Sibling members psOffsetSetToLayerFill and psOffsetWrapAround
+            ' use 1 and 2, so 3 must stay unique.
+            accessor.result = IntegerType.Result(3)
+            accessor.resolved = True
+            Return accessor.result
+        End Function
+    End Class
+
+    Protected Overrides Sub InitializeMetadata()
+        Dim action As New action_noparam(ResolverActionAttributes.Constant)
+        _actions.Add(action)
+    End Sub
+
+    Public Overrides ReadOnly Property Name As String
+        Get
+            Return "psOffsetRepeatEdgePixels"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ResultTypeIds As String
+        Get
+            Return IntegerType.Id
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property SubjectTypeIds As String
+        Get
+            Return PhotoshopPsOffsetUndefinedAreasType.Id
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property Id As String
+        Get
+            ' The group id "photoshop.psoffsetundefinedareas" followed by the lowercase member
+            ' name.
+            Return "photoshop.psoffsetundefinedareas.psoffsetrepeatedgepixels"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property TypeId As String
+        Get
+            Return Id
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ImageKeys As String
+        Get
+            Return "constant"
+        End Get
+    End Property
+End Class

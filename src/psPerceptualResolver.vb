@@ -1,0 +1,81 @@
+Imports System.ComponentModel.Composition
+Imports cyrevan.script.common
+Imports cyrevan.script.uia.common
+
+<Export(GetType(IElementResolver))>
+Public Class psPerceptualResolver
+    Inherits AbstractPhotoshopResolver
+
+    Protected Overrides Sub InitializeMetadata()
+        ' Constant because the result is fixed. The PsIntent group uses None.
+        Dim action_noparam As New action_noparam(ResolverActionAttributes.Constant)
+        _actions.Add(action_noparam)
+    End Sub
+
+    Public Overrides ReadOnly Property Name As String
+        Get
+            Return "psPerceptual"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ResultTypeIds As String
+        Get
+            Return IntegerType.Id
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property SubjectTypeIds As String
+        Get
+            ' This name is reached only through PsIntent, which produces this subject type.
+            Return PhotoshopPsIntentType.Id
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property Id As String
+        Get
+            ' Shares the photoshop.psintent prefix with the group id and must stay in step
+            ' with it.
+            Return "photoshop.psintent.psperceptual"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property TypeId As String
+        Get
+            Return Id
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ImageKeys As String
+        Get
+            Return "constant"
+        End Get
+    End Property
+
+    Public Class action_noparam : Inherits ElementResolverAction
+
+        Public Sub New(ByVal attributes As ResolverActionAttributes)
+            ' These ids must agree with SubjectTypeIds and ResultTypeIds above.
+            MyBase.New("noparam", attributes, PhotoshopPsIntentType.Id, IntegerType.Id)
+        End Sub
+
+        Public Overrides Function CanHandle(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Boolean
+            ' Any use with parameters returns False here, so no arguments are taken.
+            If accessor.Has0Params Then
+                Return True
+            End If
+
+            'no match, don't raise fault
+            Return False
+        End Function
+
+        Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
+            ' The intent numbers are 1 here, 3 for psRelativeColorimetric and 4 for
+            ' psAbsoluteColorimetric. Scripts get this integer as written.
+            Dim resultValue As Result = IntegerType.Result(1)
+            accessor.result = resultValue
+            accessor.resolved = True
+            Return accessor.result
+        End Function
+    End Class
+
+End Class

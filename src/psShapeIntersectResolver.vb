@@ -1,0 +1,102 @@
+Imports System.ComponentModel.Composition
+Imports cyrevan.script.common
+
+''' <summary>
+''' Exported through MEF as an IElementResolver. That export is how psShapeIntersect becomes visible
+''' to the script engine.
+''' </summary>
+<Export(GetType(IElementResolver))>
+Public Class psShapeIntersectResolver
+	Inherits AbstractPhotoshopResolver
+
+	Protected Overrides Sub InitializeMetadata()
+		' add actions
+		Dim action_noparam_descriptor As New action_noparam(ResolverActionAttributes.Constant)
+		_actions.Add(action_noparam_descriptor)
+	End Sub
+	
+	Public Class action_noparam
+		Inherits ElementResolverAction
+		' Constructor
+		Public Sub New(attributes As ResolverActionAttributes)
+			' This is a member of the shape-operation group that yields an integer. Keep it
+			' consistent with SubjectTypeIds and ResultTypeIds.
+			MyBase.New("noparam", attributes, PhotoshopPsShapeOperationType.Id, IntegerType.Id)
+		End Sub
+		
+		' Has Members
+		Public Overrides Function CanHandle(resolver As IElementResolver,
+										scope As Scope,
+										context As ElementContext,
+										accessor As ElementAccessor) As Boolean
+			' handle correctly
+			If accessor.Has0Params Then
+				' The constant takes no arguments, so any parameter makes this action decline.
+				Return True
+			End If
+				
+			' otherwise
+			Return False
+		End Function
+		
+		'Execute 0 params
+		Public Overrides Function Execute(resolver As IElementResolver,
+										scope As Scope,
+										context As ElementContext,
+										accessor As ElementAccessor) As Object
+			' get result
+			Dim elementResult As Result = IntegerType.Result(3)
+			
+			' The value 3 is intersect, between XOR 2 and subtract 4. Scripts that compare against
+			' this constant see any change.
+			accessor.result = elementResult
+			accessor.resolved = True
+			Return accessor.result
+		End Function	
+	End Class
+	
+	'override properties
+	'Name
+	Public Overrides ReadOnly Property Name As String
+		Get
+			Return "psShapeIntersect"
+		End Get
+	End Property
+
+	' explicit result types which are returned by the efferent resolvers ( if any )
+	Public Overrides ReadOnly Property ResultTypeIds As String
+		Get
+			Return IntegerType.Id
+		End Get
+	End Property
+
+	' Subject Type
+	Public Overrides ReadOnly Property SubjectTypeIds As String
+		Get
+			Return PhotoshopPsShapeOperationType.Id
+		End Get
+	End Property
+
+	' id
+	Public Shared Shadows ReadOnly Property Id As String
+		Get
+			' The Id nests under "photoshop.psshapeoperation", followed by the lowercased Name.
+			Return "photoshop.psshapeoperation.psshapeintersect"
+		End Get
+	End Property
+	
+	' virtual type associated with this type
+	Public Overrides ReadOnly Property TypeId As String
+		Get
+			Return Id
+		End Get
+	End Property
+	
+	'image key
+	Public Overrides ReadOnly Property ImageKeys As String
+		Get
+			Return "constant"
+		End Get
+	End Property	
+	
+End Class
