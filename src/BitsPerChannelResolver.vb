@@ -79,7 +79,7 @@ Public Class BitsPerChannelResolver : Inherits AbstractPhotoshopResolver
 
     Public Class action_camerarawopenoptions_bitsperchannel : Inherits ElementResolverAction
         Public Sub New(attributes As ResolverActionAttributes)
-            MyBase.New("camerarawopenoptions", attributes, cyrevan.script.photoshop.resolvers.PhotoshopCameraRAWOpenOptionsType.id, cyrevan.script.photoshop.resolvers.PhotoshopPsBitsPerChannelTypeType.id)
+            MyBase.New("camerarawopenoptions", attributes, cyrevan.script.photoshop.PhotoshopCameraRAWOpenOptionsType.id, cyrevan.script.photoshop.PhotoshopPsBitsPerChannelTypeType.id)
         End Sub
 
         ''' <summary>
@@ -112,7 +112,7 @@ Public Class BitsPerChannelResolver : Inherits AbstractPhotoshopResolver
 
     Public Class action_document_bitsperchannel : Inherits ElementResolverAction
         Public Sub New(attributes As ResolverActionAttributes)
-            MyBase.New("document", attributes, cyrevan.script.photoshop.resolvers.PhotoshopDocumentType.id, cyrevan.script.photoshop.resolvers.PhotoshopPsBitsPerChannelTypeType.id)
+            MyBase.New("document", attributes, cyrevan.script.photoshop.PhotoshopDocumentType.id, cyrevan.script.photoshop.PhotoshopPsBitsPerChannelTypeType.id)
         End Sub
 
         Public Overrides Function CanHandle(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Boolean
@@ -136,7 +136,7 @@ Public Class BitsPerChannelResolver : Inherits AbstractPhotoshopResolver
 
     Public Class action_pdfopenoptions_bitsperchannel : Inherits ElementResolverAction
         Public Sub New(attributes As ResolverActionAttributes)
-            MyBase.New("pdfopenoptions", attributes, cyrevan.script.photoshop.resolvers.PhotoshopPDFOpenOptionsType.id, cyrevan.script.photoshop.resolvers.PhotoshopPsBitsPerChannelTypeType.id)
+            MyBase.New("pdfopenoptions", attributes, cyrevan.script.photoshop.PhotoshopPDFOpenOptionsType.id, cyrevan.script.photoshop.PhotoshopPsBitsPerChannelTypeType.id)
         End Sub
 
         Public Overrides Function CanHandle(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Boolean
@@ -162,7 +162,7 @@ Public Class BitsPerChannelResolver : Inherits AbstractPhotoshopResolver
         Public Sub New(attributes As ResolverActionAttributes)
             ' This is the only action here declaring IntegerType as its result. Execute below
             ' wraps with IntegerType to match, and the two must change together.
-            MyBase.New("rawformatopenoptions", attributes, cyrevan.script.photoshop.resolvers.PhotoshopRawFormatOpenOptionsType.id, cyrevan.script.common.IntegerType.id)
+            MyBase.New("rawformatopenoptions", attributes, cyrevan.script.photoshop.PhotoshopRawFormatOpenOptionsType.id, cyrevan.script.common.IntegerType.id)
         End Sub
 
         Public Overrides Function CanHandle(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Boolean

@@ -57,7 +57,7 @@ Public Class BlackResolver : Inherits AbstractPhotoshopResolver
 
     Public Class action_cmykcolor_black : Inherits ElementResolverAction
         Public Sub New(attributes As ResolverActionAttributes)
-            MyBase.New("cmykcolor", attributes, cyrevan.script.photoshop.resolvers.PhotoshopCMYKColorType.id, cyrevan.script.common.DoubleType.id)
+            MyBase.New("cmykcolor", attributes, cyrevan.script.photoshop.PhotoshopCMYKColorType.id, cyrevan.script.common.DoubleType.id)
         End Sub
 
         ''' <summary>

@@ -68,7 +68,7 @@ Public Class BlendModeResolver : Inherits AbstractPhotoshopResolver
 
     Public Class action_artlayer_blendmode : Inherits ElementResolverAction
         Public Sub New(attributes As ResolverActionAttributes)
-            MyBase.New("artlayer", attributes, cyrevan.script.photoshop.resolvers.PhotoshopArtLayerType.id, cyrevan.script.photoshop.resolvers.PhotoshopPsBlendModeType.id)
+            MyBase.New("artlayer", attributes, cyrevan.script.photoshop.PhotoshopArtLayerType.id, cyrevan.script.photoshop.PhotoshopPsBlendModeType.id)
         End Sub
 
         Public Overrides Function CanHandle(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Boolean
@@ -100,7 +100,7 @@ Public Class BlendModeResolver : Inherits AbstractPhotoshopResolver
     ''' </summary>
     Public Class action_layerset_blendmode : Inherits ElementResolverAction
         Public Sub New(attributes As ResolverActionAttributes)
-            MyBase.New("layerset", attributes, cyrevan.script.photoshop.resolvers.PhotoshopLayerSetType.id, cyrevan.script.photoshop.resolvers.PhotoshopPsBlendModeType.id)
+            MyBase.New("layerset", attributes, cyrevan.script.photoshop.PhotoshopLayerSetType.id, cyrevan.script.photoshop.PhotoshopPsBlendModeType.id)
         End Sub
 
         Public Overrides Function CanHandle(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Boolean

@@ -61,7 +61,7 @@ Public Class BlueHueResolver : Inherits AbstractPhotoshopResolver
 
     Public Class action_camerarawopenoptions_bluehue : Inherits ElementResolverAction
         Public Sub New(attributes As ResolverActionAttributes)
-            MyBase.New("camerarawopenoptions", attributes, cyrevan.script.photoshop.resolvers.PhotoshopCameraRAWOpenOptionsType.id, cyrevan.script.common.IntegerType.id)
+            MyBase.New("camerarawopenoptions", attributes, cyrevan.script.photoshop.PhotoshopCameraRAWOpenOptionsType.id, cyrevan.script.common.IntegerType.id)
         End Sub
 
         ''' <summary>

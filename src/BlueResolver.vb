@@ -57,7 +57,7 @@ Public Class BlueResolver : Inherits AbstractPhotoshopResolver
 
     Public Class action_rgbcolor_blue : Inherits ElementResolverAction
         Public Sub New(attributes As ResolverActionAttributes)
-            MyBase.New("rgbcolor", attributes, cyrevan.script.photoshop.resolvers.PhotoshopRGBColorType.id, cyrevan.script.common.DoubleType.id)
+            MyBase.New("rgbcolor", attributes, cyrevan.script.photoshop.PhotoshopRGBColorType.id, cyrevan.script.common.DoubleType.id)
         End Sub
 
         ''' <summary>

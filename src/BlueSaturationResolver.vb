@@ -61,7 +61,7 @@ Public Class BlueSaturationResolver : Inherits AbstractPhotoshopResolver
 
     Public Class action_camerarawopenoptions_bluesaturation : Inherits ElementResolverAction
         Public Sub New(attributes As ResolverActionAttributes)
-            MyBase.New("camerarawopenoptions", attributes, cyrevan.script.photoshop.resolvers.PhotoshopCameraRAWOpenOptionsType.id, cyrevan.script.common.IntegerType.id)
+            MyBase.New("camerarawopenoptions", attributes, cyrevan.script.photoshop.PhotoshopCameraRAWOpenOptionsType.id, cyrevan.script.common.IntegerType.id)
         End Sub
 
         ''' <summary>

@@ -61,7 +61,7 @@ Public Class BlurResolver : Inherits AbstractPhotoshopResolver
 
     Public Class action_exportoptionssaveforweb_blur : Inherits ElementResolverAction
         Public Sub New(attributes As ResolverActionAttributes)
-            MyBase.New("exportoptionssaveforweb", attributes, cyrevan.script.photoshop.resolvers.PhotoshopExportOptionsSaveForWebType.id, cyrevan.script.common.DoubleType.id)
+            MyBase.New("exportoptionssaveforweb", attributes, cyrevan.script.photoshop.PhotoshopExportOptionsSaveForWebType.id, cyrevan.script.common.DoubleType.id)
         End Sub
 
         ''' <summary>

@@ -68,7 +68,7 @@ Public Class BorderResolver : Inherits AbstractPhotoshopResolver
 
     Public Class action_galleryimagesoptions_border : Inherits ElementResolverAction
         Public Sub New(attributes As ResolverActionAttributes)
-            MyBase.New("galleryimagesoptions", attributes, cyrevan.script.photoshop.resolvers.PhotoshopGalleryImagesOptionsType.id, cyrevan.script.common.IntegerType.id)
+            MyBase.New("galleryimagesoptions", attributes, cyrevan.script.photoshop.PhotoshopGalleryImagesOptionsType.id, cyrevan.script.common.IntegerType.id)
         End Sub
 
         ''' <summary>
@@ -104,7 +104,7 @@ Public Class BorderResolver : Inherits AbstractPhotoshopResolver
     ''' </summary>
     Public Class action_gallerythumbnailoptions_border : Inherits ElementResolverAction
         Public Sub New(attributes As ResolverActionAttributes)
-            MyBase.New("gallerythumbnailoptions", attributes, cyrevan.script.photoshop.resolvers.PhotoshopGalleryThumbnailOptionsType.id, cyrevan.script.common.IntegerType.id)
+            MyBase.New("gallerythumbnailoptions", attributes, cyrevan.script.photoshop.PhotoshopGalleryThumbnailOptionsType.id, cyrevan.script.common.IntegerType.id)
         End Sub
 
         Public Overrides Function CanHandle(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Boolean

@@ -5,7 +5,7 @@ Imports cyrevan.script.common
 ''' </summary>
 <System.ComponentModel.Composition.Export(GetType(cyrevan.script.common.IElementResolver))> _
 Public Class psWipeLeftResolver
-    Inherits cyrevan.script.photoshop.AbstractPhotoshopResolver
+    Inherits cyrevan.script.photoshop.resolvers.AbstractPhotoshopResolver
 
 #Region " Actions"
     Public Class action_noparam

@@ -37,9 +37,9 @@ Module PSUtils
                 For Each gpointInfo In subPathItem.PathPoints
                     ' Anchor and the direction handles come back as two-element arrays in the
                     ' order x, y.
-                    Dim aParr() = gpointInfo.Anchor
-                    Dim lParr() = gpointInfo.LeftDirection
-                    Dim rParr() = gpointInfo.RightDirection
+                    Dim aParr() As Object = gpointInfo.Anchor
+                    Dim lParr() As Object = gpointInfo.LeftDirection
+                    Dim rParr() As Object = gpointInfo.RightDirection
 
                     Dim gpointDef As New PathPointDef()
                     gpointDef.Kind = CType(gpointInfo.Kind, Integer)
