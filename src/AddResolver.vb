@@ -44,7 +44,8 @@ Public Class AddResolver
         Dim action_documents_add As New action_documents_add(0)
         ' The nine document parameters are listed in positional order. Execute reads them as
         ' width, height and resolution (Double), name (String), mode and initial fill (Int32),
-        ' then pixel aspect ratio (Double).
+        ' pixel aspect ratio (Double), then bits per channel (Int32) and colour profile name
+        ' (String).
         Dim action_documents_add_p1 As New ElementResolverParameter("Width", ObjectType.Id, False)
         action_documents_add.Add(action_documents_add_p1)
         Dim action_documents_add_p2 As New ElementResolverParameter("Height", ObjectType.Id, False)
@@ -372,7 +373,7 @@ Public Class AddResolver
                 Dim param9 As String = ScriptUtils.UndoubleQuotes(accessor.param9)
                 Dim documents
                 documents = accessor.prev.result.Obj
-                Dim document = documents.Add(Double.Parse(param1), Double.Parse(param2), Double.Parse(param3), param4, Int32.Parse(param5), Int32.Parse(param6), Double.Parse(param7))
+                Dim document = documents.Add(Double.Parse(param1), Double.Parse(param2), Double.Parse(param3), param4, Int32.Parse(param5), Int32.Parse(param6), Double.Parse(param7), Int32.Parse(param8), param9)
 
                 accessor.result = PhotoshopDocumentType.Result(document)
                 accessor.resolved = True
