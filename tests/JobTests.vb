@@ -28,8 +28,9 @@ Public Class JobTests
 
     <Fact>
     Public Sub Discovery_ComposingYieldsResolversWhoseActionsTakeTheirListedSubjects()
-        Assert.True(host.Resolvers.Count() > 1400)
-        Assert.True(host.ResultTypes.Count() > 200)
+        Dim exported = GetType(PhotoshopType).Assembly.GetTypes().Where(Function(t) Not t.IsAbstract)
+        Assert.Equal(exported.Count(Function(t) GetType(IElementResolver).IsAssignableFrom(t)), host.Resolvers.Count())
+        Assert.Equal(exported.Count(Function(t) GetType(IResultType).IsAssignableFrom(t)), host.ResultTypes.Count())
         Assert.Contains(host.ResultTypes, Function(t) t.TypeId = "photoshop.document" AndAlso t.IsReferenceType)
         Assert.Contains(host.ResultTypes, Function(t) t.TypeId = "photoshop.psblendmode" AndAlso t.IsEnumType)
         For Each resolver In host.Resolvers

@@ -36,11 +36,9 @@ Public Class PhotoshopObject
         Return True
     End Function
 
+    ''' <summary>VB's late binder sends every read and call here.</summary>
     Public Overrides Function TryInvokeMember(binder As InvokeMemberBinder, args() As Object, ByRef result As Object) As Boolean
-        Return TryInvokeMember(binder.Name, args, result)
-    End Function
-
-    Private Overloads Function TryInvokeMember(name As String, args() As Object, ByRef result As Object) As Boolean
+        Dim name = binder.Name
         If args.Length = 0 AndAlso m_values.ContainsKey(name) Then
             result = m_values(name)
             Return True
