@@ -31,8 +31,7 @@ Public Class ScriptHost
         Dim assignAt = IndexOutside(chain, "="c)
         Dim value As Result = Nothing
         If assignAt >= 0 Then
-            Dim literal = Argument(chain.Substring(assignAt + 1).Trim())
-            value = If(TypeOf literal Is Result, literal, StringType.Result(ScriptUtils.UndoubleQuotes(literal)))
+            value = StringType.Result(ScriptUtils.UndoubleQuotes(chain.Substring(assignAt + 1).Trim()))
             chain = chain.Substring(0, assignAt).Trim()
         End If
 
