@@ -84,15 +84,17 @@ Public Class BatchResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As common.IElementResolver, ByVal scope As common.Scope, ByVal context As common.ElementContext, ByVal accessor As common.ElementAccessor) As Object
-            ' Every argument goes through CStr and then ScriptUtils.UndoubleQuotes, so Batch
-            ' only ever receives strings, including for InputFiles and Options.
-            Dim lParam1 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
+            ' Action and From go through CStr and then ScriptUtils.UndoubleQuotes; InputFiles
+            ' and Options pass a Result's object on as it is, and text unquoted.
+            Dim lParam1 As Object = accessor.param1
+            If TypeOf lParam1 Is Result Then lParam1 = CType(lParam1, Result).AnyVal Else lParam1 = ScriptUtils.UndoubleQuotes(lParam1)
             Dim lParam2 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param2))
             Dim lParam3 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param3))
-            Dim lParam4 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param4))
+            Dim lParam4 As Object = accessor.param4
+            If TypeOf lParam4 Is Result Then lParam4 = CType(lParam4, Result).AnyVal Else lParam4 = ScriptUtils.UndoubleQuotes(lParam4)
             Dim subject As Object = accessor.prev.result.Obj
 
-            ' This is a late-bound call with four strings, so a mismatch in argument count or
+            ' This is a late-bound call, so a mismatch in argument count or
             ' type fails only at run time.
             Dim val = subject.Batch(lParam1, lParam2, lParam3, lParam4)
 
