@@ -59,7 +59,7 @@ Public Class CMYKColorResolver
         Public Overrides Function CanHandle(resolver As cyrevan.script.common.IElementResolver, scope As cyrevan.script.common.Scope, context As cyrevan.script.common.ElementContext, accessor As cyrevan.script.common.ElementAccessor) As Boolean
             ' Only the argument count is tested; the type of the preceding value is not looked
             ' at.
-            If accessor.Has0Params OrElse accessor.Has1Params OrElse accessor.Has4Params Then
+            If accessor.Has0Params OrElse accessor.Has4Params Then
                 Return True
             End If
 
