@@ -75,9 +75,9 @@ Public Class ContractResolver
             ' throws FormatException before the selection is touched.
             Dim by As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
             Dim subject = accessor.prev.result.Obj
-            ' Double.Parse uses the current culture. Where a comma is the decimal separator,
-            ' the text "2.5" is not read as 2.5.
-            subject.Contract(Double.Parse(by))
+            ' Double.Parse uses the invariant culture, so the text "2.5" is read as 2.5
+            ' whatever the machine's decimal separator.
+            subject.Contract(Double.Parse(by, CultureInfo.InvariantCulture))
             ' Returns the selection itself, which matches the declared SubjectType.Id result,
             ' so later calls can chain on it.
             accessor.result = accessor.prev.result
