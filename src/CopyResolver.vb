@@ -81,7 +81,11 @@ Public Class CopyResolver
             ' converts it at call time.
             Dim merge As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
             Dim subject = accessor.prev.result.Obj
-            subject.Copy(merge)
+            If (accessor.Has0Params) Then
+                subject.Copy()
+            Else
+                subject.Copy(merge)
+            End If
             ' Returns the empty result, unlike the selection action, which returns its
             ' subject.
             accessor.result = EmptyType.Result()
