@@ -80,9 +80,9 @@ Public Class FeatherResolver
 
       Dim by As String = ScriptUtils.UndoubleQuotes(accessor.param1)
       Dim pss = accessor.prev.result.Obj
-      ' Double.Parse uses the current culture and throws on empty or non-numeric text. Under a
-      ' culture with comma decimals, "2.5" reads as 25.
-      pss.Feather(Double.Parse(by))
+      ' Double.Parse uses the invariant culture and throws on empty or non-numeric text, so
+      ' "2.5" reads as 2.5 whatever the current culture.
+      pss.Feather(Double.Parse(by, CultureInfo.InvariantCulture))
       accessor.result = accessor.prev.result
 
       accessor.resolved = True
