@@ -86,9 +86,10 @@ Public Class LinkResolver
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As Common.ElementContext, ByVal accessor As ElementAccessor) As Object
 
-            ' param1 is the With argument registered in InitializeMetadata. It is handed to
-            ' the editor as the text that UndoubleQuotes returns.
-            Dim [with] As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            ' param1 is the With argument registered in InitializeMetadata. A layer from an
+            ' earlier step arrives wrapped in a Result, and the editor gets the layer itself.
+            Dim [with] As Object = accessor.param1
+            If TypeOf [with] Is Result Then [with] = CType([with], Result).AnyVal
 
             Dim obj As Object = accessor.prev.result.Obj
             ' Late-bound call. An exception from the editor leaves Execute before resolved is
@@ -124,7 +125,8 @@ Public Class LinkResolver
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As Common.ElementContext, ByVal accessor As ElementAccessor) As Object
 
-            Dim [with] As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim [with] As Object = accessor.param1
+            If TypeOf [with] Is Result Then [with] = CType([with], Result).AnyVal
 
             Dim obj As Object = accessor.prev.result.Obj
             obj.Link([with])
