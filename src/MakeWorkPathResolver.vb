@@ -68,10 +68,10 @@ Public Class MakeWorkPathResolver
             Dim tolerance As String = ScriptUtils.UndoubleQuotes(accessor.param1)
 
             Dim self As Object = accessor.prev.result.Obj
-            ' Double.Parse uses the current culture and throws on an empty, missing or
+            ' Double.Parse uses the invariant culture and throws on an empty, missing or
             ' non-numeric tolerance before MakeWorkPath runs. For example, "0.5" parses to 0.5
-            ' where the decimal separator is a dot.
-            self.MakeWorkPath(Double.Parse(tolerance))
+            ' whatever the current culture's decimal separator is.
+            self.MakeWorkPath(Double.Parse(tolerance, CultureInfo.InvariantCulture))
             ' The previous result is passed through, so the script keeps acting on the same
             ' selection afterwards.
             accessor.result = accessor.prev.result
