@@ -30,7 +30,7 @@ Public Class PointDefResolver
     End Property
     Public Overrides ReadOnly Property Name() As String
         Get
-            Return "Path"
+            Return "PointDef"
         End Get
     End Property
 
