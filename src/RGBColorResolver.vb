@@ -68,9 +68,9 @@ Public Class RGBColorResolver
         End Sub
 
         Public Overrides Function CanHandle(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Boolean
-            ' One-argument calls pass this check, but Execute has no branch for them, so they
-            ' always end in Result.Null.
-            If accessor.Has0Params OrElse accessor.Has1Params OrElse accessor.Has3Params Then Return True
+            ' Only zero- and three-argument calls pass this check, matching the branches in
+            ' Execute.
+            If accessor.Has0Params OrElse accessor.Has3Params Then Return True
             Return False
         End Function
 

@@ -11,9 +11,9 @@ Public Class RuleTests
 
     <Fact>
     Public Sub RGBColor_ArgumentCounts()
-        ' Two arguments: no action takes them. One: taken, but answered with Null.
+        ' One or two arguments: no action takes them.
         Assert.Throws(Of InvalidOperationException)(Function() host.Run("Photoshop.RGBColor(1, 2)"))
-        Assert.Null(host.Run("Photoshop.RGBColor(1)").TypeId)
+        Assert.Throws(Of InvalidOperationException)(Function() host.Run("Photoshop.RGBColor(1)"))
         ' A non-numeric channel leaves every channel unset.
         Assert.Equal(PhotoshopRGBColorType.Id, host.Run("Photoshop.RGBColor(red, 1, 2)").TypeId)
         Assert.Empty(PhotoshopObject.Recorded)
