@@ -121,11 +121,11 @@ Public Class RotateResolver
 
             Dim prevObj As Object = accessor.prev.result.Obj
 
-            ' Double.Parse and Integer.Parse use the current culture and throw FormatException
-            ' on text that is not a number, so an angle like 12.5 depends on the machine's
-            ' decimal separator, and the anchor must be whole-number text. Rotate is
+            ' Double.Parse and Integer.Parse throw FormatException on text that is not a
+            ' number; the angle is read with the invariant culture, so an angle like 12.5
+            ' uses a dot on every machine, and the anchor must be whole-number text. Rotate is
             ' late-bound on the COM object and is resolved only at run time.
-            prevObj.Rotate(Double.Parse(param1), Integer.Parse(param2))
+            prevObj.Rotate(Double.Parse(param1, CultureInfo.InvariantCulture), Integer.Parse(param2))
 
             ' Rotation produces no value, so the previous result is passed on unchanged and
             ' the script keeps working on the same layer.
@@ -165,9 +165,9 @@ Public Class RotateResolver
 
             Dim prevObj As Object = accessor.prev.result.Obj
 
-            ' Uses the same parsing rules as the art layer action: a culture-dependent angle
+            ' Uses the same parsing rules as the art layer action: an invariant-culture angle
             ' and a whole-number anchor.
-            prevObj.Rotate(Double.Parse(param1), Integer.Parse(param2))
+            prevObj.Rotate(Double.Parse(param1, CultureInfo.InvariantCulture), Integer.Parse(param2))
 
             ' Passes the layer set on so the chain continues on it.
             accessor.result = accessor.prev.result
@@ -208,7 +208,7 @@ Public Class RotateResolver
 
             ' Uses the same parsing rules as the art layer action; a value that does not parse
             ' throws before Rotate is called.
-            prevObj.Rotate(Double.Parse(param1), Integer.Parse(param2))
+            prevObj.Rotate(Double.Parse(param1, CultureInfo.InvariantCulture), Integer.Parse(param2))
 
             ' Passes the selection on unchanged.
             accessor.result = accessor.prev.result
