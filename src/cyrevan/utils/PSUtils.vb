@@ -53,11 +53,9 @@ Module PSUtils
                 rd.subregions.Add(subrd)
             Next
 
+            ' Only the path just read is removed, so any other paths in the document are kept.
+            mainPathItem.Delete()
         End If
-
-        ' This removes every path in the document, including any the user already had, and it runs
-        ' even when no path was produced.
-        gdoc.PathItems.RemoveAll()
 
         Return rd
     End Function
@@ -278,9 +276,10 @@ Module PSUtils
                 Continue For
             Else
                 iProcessed = i
-                ' Each data line replaces the previous result, so only the last data line inside a
-                ' [SubRegion] block is returned.
-                subrd = Str2SubRegionDef(sln)
+                ' The points of every data line inside a [SubRegion] block are appended in order.
+                For Each gpt As PathPointDef In Str2SubRegionDef(sln).points
+                    subrd.points.Add(gpt)
+                Next
             End If
         Next
 
