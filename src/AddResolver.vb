@@ -286,10 +286,10 @@ Public Class AddResolver
                 Dim documents
                 documents = accessor.prev.result.Obj
 
-                ' Width and height are parsed with Double.Parse under the current culture. For
-                ' example, "800" and "600" become Add(800.0, 600.0), but "1.5" is read
-                ' differently where the decimal separator is a comma.
-                Dim document = documents.Add(Double.Parse(param1), Double.Parse(param2))
+                ' Width and height are parsed with Double.Parse under the invariant culture. For
+                ' example, "800" and "600" become Add(800.0, 600.0), and "1.5" is 1.5 whatever
+                ' the machine's decimal separator.
+                Dim document = documents.Add(Double.Parse(param1, CultureInfo.InvariantCulture), Double.Parse(param2, CultureInfo.InvariantCulture))
 
                 accessor.result = PhotoshopDocumentType.Result(document)
                 accessor.resolved = True
@@ -302,7 +302,7 @@ Public Class AddResolver
                 documents = accessor.prev.result.Obj
 
                 ' The third value is the resolution, for example "72" becomes 72.0.
-                Dim document = documents.Add(Double.Parse(param1), Double.Parse(param2), Double.Parse(param3))
+                Dim document = documents.Add(Double.Parse(param1, CultureInfo.InvariantCulture), Double.Parse(param2, CultureInfo.InvariantCulture), Double.Parse(param3, CultureInfo.InvariantCulture))
 
                 accessor.result = PhotoshopDocumentType.Result(document)
                 accessor.resolved = True
@@ -314,7 +314,7 @@ Public Class AddResolver
                 Dim documents
                 documents = accessor.prev.result.Obj
                 ' The name is passed through as text and is not parsed.
-                Dim document = documents.Add(Double.Parse(param1), Double.Parse(param2), Double.Parse(param3), param4)
+                Dim document = documents.Add(Double.Parse(param1, CultureInfo.InvariantCulture), Double.Parse(param2, CultureInfo.InvariantCulture), Double.Parse(param3, CultureInfo.InvariantCulture), param4)
 
                 accessor.result = PhotoshopDocumentType.Result(document)
                 accessor.resolved = True
@@ -328,7 +328,7 @@ Public Class AddResolver
                 documents = accessor.prev.result.Obj
                 ' The mode is parsed as an Int32, so text such as "2.0" throws instead of
                 ' rounding.
-                Dim document = documents.Add(Double.Parse(param1), Double.Parse(param2), Double.Parse(param3), param4, Int32.Parse(param5))
+                Dim document = documents.Add(Double.Parse(param1, CultureInfo.InvariantCulture), Double.Parse(param2, CultureInfo.InvariantCulture), Double.Parse(param3, CultureInfo.InvariantCulture), param4, Int32.Parse(param5))
 
                 accessor.result = PhotoshopDocumentType.Result(document)
                 accessor.resolved = True
@@ -342,7 +342,7 @@ Public Class AddResolver
                 Dim documents
                 documents = accessor.prev.result.Obj
                 ' The initial fill is also parsed as an Int32.
-                Dim document = documents.Add(Double.Parse(param1), Double.Parse(param2), Double.Parse(param3), param4, Int32.Parse(param5), Int32.Parse(param6))
+                Dim document = documents.Add(Double.Parse(param1, CultureInfo.InvariantCulture), Double.Parse(param2, CultureInfo.InvariantCulture), Double.Parse(param3, CultureInfo.InvariantCulture), param4, Int32.Parse(param5), Int32.Parse(param6))
 
                 accessor.result = PhotoshopDocumentType.Result(document)
                 accessor.resolved = True
@@ -357,7 +357,7 @@ Public Class AddResolver
                 Dim documents
                 documents = accessor.prev.result.Obj
                 ' The pixel aspect ratio is parsed as a Double, for example "1.0" becomes 1.0.
-                Dim document = documents.Add(Double.Parse(param1), Double.Parse(param2), Double.Parse(param3), param4, Int32.Parse(param5), Int32.Parse(param6), Double.Parse(param7))
+                Dim document = documents.Add(Double.Parse(param1, CultureInfo.InvariantCulture), Double.Parse(param2, CultureInfo.InvariantCulture), Double.Parse(param3, CultureInfo.InvariantCulture), param4, Int32.Parse(param5), Int32.Parse(param6), Double.Parse(param7, CultureInfo.InvariantCulture))
 
                 accessor.result = PhotoshopDocumentType.Result(document)
                 accessor.resolved = True
@@ -373,7 +373,7 @@ Public Class AddResolver
                 Dim param9 As String = ScriptUtils.UndoubleQuotes(accessor.param9)
                 Dim documents
                 documents = accessor.prev.result.Obj
-                Dim document = documents.Add(Double.Parse(param1), Double.Parse(param2), Double.Parse(param3), param4, Int32.Parse(param5), Int32.Parse(param6), Double.Parse(param7), Int32.Parse(param8), param9)
+                Dim document = documents.Add(Double.Parse(param1, CultureInfo.InvariantCulture), Double.Parse(param2, CultureInfo.InvariantCulture), Double.Parse(param3, CultureInfo.InvariantCulture), param4, Int32.Parse(param5), Int32.Parse(param6), Double.Parse(param7, CultureInfo.InvariantCulture), Int32.Parse(param8), param9)
 
                 accessor.result = PhotoshopDocumentType.Result(document)
                 accessor.resolved = True

@@ -97,13 +97,12 @@ Public Class CMYKColorResolver
                         IsNumeric(magenta) AndAlso
                         IsNumeric(yellow) AndAlso
                         IsNumeric(black) Then
-                        ' IsNumeric and Double.Parse both follow the current culture, so
-                        ' "12.5" and "12,5" are read differently depending on the system's
-                        ' number format.
-                        color.Cyan = Double.Parse(cyan)
-                        color.Magenta = Double.Parse(magenta)
-                        color.Yellow = Double.Parse(yellow)
-                        color.Black = Double.Parse(black)
+                        ' Double.Parse reads the values under the invariant culture, so "12.5"
+                        ' is 12.5 whatever the system's number format.
+                        color.Cyan = Double.Parse(cyan, CultureInfo.InvariantCulture)
+                        color.Magenta = Double.Parse(magenta, CultureInfo.InvariantCulture)
+                        color.Yellow = Double.Parse(yellow, CultureInfo.InvariantCulture)
+                        color.Black = Double.Parse(black, CultureInfo.InvariantCulture)
                     End If
 
                     accessor.result = PhotoshopCMYKColorType.Result(color)

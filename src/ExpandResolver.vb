@@ -66,12 +66,12 @@ Public Class ExpandResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            ' Double.Parse uses the current culture, so the decimal separator a script must use
-            ' depends on the machine's regional settings. Non-numeric text throws FormatException.
+            ' Double.Parse uses the invariant culture, so a script writes a dot as the decimal
+            ' separator on every machine. Non-numeric text throws FormatException.
             Dim by As String = ScriptUtils.UndoubleQuotes(accessor.param1)
 
             Dim selection = accessor.prev.result.Obj
-            selection.Expand(Double.Parse(by))
+            selection.Expand(Double.Parse(by, CultureInfo.InvariantCulture))
 
             ' The selection result passes on unchanged, so further selection calls can chain on
             ' it.

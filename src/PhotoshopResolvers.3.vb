@@ -616,12 +616,12 @@ Public Class ResizeCanvasResolver
             Dim anchor As String = cyrevan.script.common.ScriptUtils.UndoubleQuotes(CType(accessor.param3, String))
             Dim subject As Object = accessor.prev.result.Obj
 
-            ' Width and height are parsed with Double.Parse and the anchor with Integer.Parse, all
-            ' under the current culture, so text such as "1.5" can be rejected or read differently
-            ' where the decimal separator differs. Non-numeric text throws FormatException and a
+            ' Width and height are parsed with Double.Parse under the invariant culture and the
+            ' anchor with Integer.Parse, so "1.5" is 1.5 on every machine and a fractional anchor
+            ' is rejected. Non-numeric text throws FormatException and a
             ' missing argument throws ArgumentNullException, both before the canvas is touched.
             ' For example "800", "600" and "5" become 800.0, 600.0 and 5.
-            subject.ResizeCanvas(Double.Parse(width), Double.Parse(height), Integer.Parse(anchor))
+            subject.ResizeCanvas(Double.Parse(width, CultureInfo.InvariantCulture), Double.Parse(height, CultureInfo.InvariantCulture), Integer.Parse(anchor))
             ' The document itself is passed on as the result instead of an empty value, matching
             ' the SubjectType.Id result type given to the base constructor and returned by
             ' ResultTypeIds, so a following step still operates on the same document.

@@ -65,10 +65,9 @@ Public Class PointDefResolver
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
             Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
             Dim param2 As String = ScriptUtils.UndoubleQuotes(accessor.param2)
-            ' Double.Parse uses the current culture, so the decimal separator depends on the
-            ' locale. For example, "10" and "20.5" give PointDef(10, 20.5) under an
-            ' invariant-style culture. Non-numeric text throws FormatException.
-            Dim ref As New PointDef(Double.Parse(param1), Double.Parse(param2))
+            ' Double.Parse uses the invariant culture, so "10" and "20.5" give
+            ' PointDef(10, 20.5) whatever the locale. Non-numeric text throws FormatException.
+            Dim ref As New PointDef(Double.Parse(param1, CultureInfo.InvariantCulture), Double.Parse(param2, CultureInfo.InvariantCulture))
 
             accessor.result = PointDefType.Result(ref)
             accessor.resolved = True

@@ -95,9 +95,8 @@ Public Class PutUnitDoubleResolver
 			uiUnitName = ScriptUtils.UndoubleQuotes(accessor.param3)
 			Dim subject As Object = accessor.prev.result.Obj
 			' Key and unit are parsed as Int32, and the value with Double.Parse under the
-			' current culture. Under a culture whose decimal separator is a comma, "1.5" is
-			' read as 15.
-			subject.PutUnitDouble(Integer.Parse(desiredClassName), Integer.Parse(valueName), Double.Parse(uiUnitName))
+			' invariant culture, so "1.5" is read as 1.5 on every machine.
+			subject.PutUnitDouble(Integer.Parse(desiredClassName), Integer.Parse(valueName), Double.Parse(uiUnitName, CultureInfo.InvariantCulture))
 
 			' The descriptor is returned so further puts can chain on it.
 			accessor.result = accessor.prev.result
@@ -133,9 +132,9 @@ Public Class PutUnitDoubleResolver
 			valueName = ScriptUtils.UndoubleQuotes(accessor.param1)
 			uiUnitName = ScriptUtils.UndoubleQuotes(accessor.param2)
 			Dim subject As Object = accessor.prev.result.Obj
-			' This is a late-bound call to the two-argument list overload. Culture rules for
-			' Double.Parse apply here too.
-			subject.PutUnitDouble(Integer.Parse(valueName), Double.Parse(uiUnitName))
+			' This is a late-bound call to the two-argument list overload. The value is read
+			' under the invariant culture here too.
+			subject.PutUnitDouble(Integer.Parse(valueName), Double.Parse(uiUnitName, CultureInfo.InvariantCulture))
 
 			' The list is returned, not Empty, so calls can chain on it.
 			accessor.result = accessor.prev.result

@@ -97,9 +97,9 @@ Public Class RGBColorResolver
                     ' If any channel is non-numeric, no channel is set and the colour keeps the
                     ' editor's defaults instead of failing.
                     If IsNumeric(paramred) AndAlso IsNumeric(paramgreen) AndAlso IsNumeric(paramblue) Then
-                        rgbcolor.Red = Double.Parse(paramred)
-                        rgbcolor.Green = Double.Parse(paramgreen)
-                        rgbcolor.Blue = Double.Parse(paramblue)
+                        rgbcolor.Red = Double.Parse(paramred, CultureInfo.InvariantCulture)
+                        rgbcolor.Green = Double.Parse(paramgreen, CultureInfo.InvariantCulture)
+                        rgbcolor.Blue = Double.Parse(paramblue, CultureInfo.InvariantCulture)
                     End If
                     accessor.result = PhotoshopRGBColorType.Result(rgbcolor)
                     accessor.resolved = True

@@ -82,13 +82,13 @@ Public Class ResizeImageResolver
                 Dim p1 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
                 Dim p2 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param2))
                 Dim obj = accessor.prev.result.Obj
-                obj.ResizeImage(Double.Parse(p1), Double.Parse(p2))
+                obj.ResizeImage(Double.Parse(p1, CultureInfo.InvariantCulture), Double.Parse(p2, CultureInfo.InvariantCulture))
             ElseIf accessor.Has3Params Then
                 Dim p1 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
                 Dim p2 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param2))
                 Dim p3 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param3))
                 Dim obj = accessor.prev.result.Obj
-                obj.ResizeImage(Double.Parse(p1), Double.Parse(p2), Double.Parse(p3))
+                obj.ResizeImage(Double.Parse(p1, CultureInfo.InvariantCulture), Double.Parse(p2, CultureInfo.InvariantCulture), Double.Parse(p3, CultureInfo.InvariantCulture))
             ElseIf accessor.Has4Params Then
                 Dim p1 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
                 Dim p2 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param2))
@@ -97,7 +97,7 @@ Public Class ResizeImageResolver
                 Dim obj = accessor.prev.result.Obj
                 ' Only the resample method is parsed as Integer, so a value such as "2.0"
                 ' throws where the other three would accept it.
-                obj.ResizeImage(Double.Parse(p1), Double.Parse(p2), Double.Parse(p3), Integer.Parse(p4))
+                obj.ResizeImage(Double.Parse(p1, CultureInfo.InvariantCulture), Double.Parse(p2, CultureInfo.InvariantCulture), Double.Parse(p3, CultureInfo.InvariantCulture), Integer.Parse(p4))
             End If
 
             ' The document is passed on as the result, so it stays the subject for what

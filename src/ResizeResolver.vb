@@ -103,14 +103,14 @@ Public Class ResizeResolver
 
         Public Overrides Function Execute(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Object
             ' Arguments are unquoted script text. Horizontal and vertical go through
-            ' Double.Parse and anchor through Integer.Parse, both using the current culture. A
+            ' Double.Parse under the invariant culture and anchor through Integer.Parse. A
             ' non-numeric value, or a fractional anchor such as "1.5", throws instead of
             ' resizing.
             Dim p1 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
             Dim p2 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param2))
             Dim p3 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param3))
             Dim obj = accessor.prev.result.Obj
-            obj.Resize(Double.Parse(p1), Double.Parse(p2), Integer.Parse(p3))
+            obj.Resize(Double.Parse(p1, CultureInfo.InvariantCulture), Double.Parse(p2, CultureInfo.InvariantCulture), Integer.Parse(p3))
 
             ' The subject itself is passed on as the result, not a new value.
             accessor.result = accessor.prev.result
@@ -140,7 +140,7 @@ Public Class ResizeResolver
             Dim p2 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param2))
             Dim p3 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param3))
             Dim obj = accessor.prev.result.Obj
-            obj.Resize(Double.Parse(p1), Double.Parse(p2), Integer.Parse(p3))
+            obj.Resize(Double.Parse(p1, CultureInfo.InvariantCulture), Double.Parse(p2, CultureInfo.InvariantCulture), Integer.Parse(p3))
 
             accessor.result = accessor.prev.result
             accessor.resolved = True
@@ -169,7 +169,7 @@ Public Class ResizeResolver
             Dim p2 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param2))
             Dim p3 As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param3))
             Dim obj = accessor.prev.result.Obj
-            obj.Resize(Double.Parse(p1), Double.Parse(p2), Integer.Parse(p3))
+            obj.Resize(Double.Parse(p1, CultureInfo.InvariantCulture), Double.Parse(p2, CultureInfo.InvariantCulture), Integer.Parse(p3))
 
             accessor.result = accessor.prev.result
             accessor.resolved = True

@@ -83,9 +83,9 @@ Public Class SelectBorderResolver : Inherits AbstractPhotoshopResolver
             ' numeric text for Double.Parse.
             Dim w = cyrevan.script.common.ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
             Dim obj = accessor.prev.result.Obj
-            ' Double.Parse uses the current culture, so "2.5" parses as 2.5 only where the
-            ' decimal separator is a period. Non-numeric text throws FormatException.
-            obj.SelectBorder(Double.Parse(w))
+            ' Double.Parse uses the invariant culture, so "2.5" parses as 2.5 whatever the
+            ' machine's decimal separator. Non-numeric text throws FormatException.
+            obj.SelectBorder(Double.Parse(w, CultureInfo.InvariantCulture))
             accessor.result = accessor.prev.result
             accessor.resolved = True
             Return accessor.result

@@ -186,9 +186,9 @@ Else If accessor.Has3Params Then
             
             Dim o As Object = accessor.prev.result.Obj
 
-            ' Double.Parse uses the current culture, so whether a feather of 1.5 is written "1.5"
-            ' or "1,5" depends on machine settings.
-            o.Select(Region, Int32.Parse(Type), Double.Parse(Feather))
+            ' Double.Parse uses the invariant culture, so a feather of 1.5 is written "1.5" on
+            ' every machine.
+            o.Select(Region, Int32.Parse(Type), Double.Parse(Feather, CultureInfo.InvariantCulture))
             
 Else If accessor.Has4Params Then            
             Dim Region = accessor.param1
@@ -209,7 +209,7 @@ Else If accessor.Has4Params Then
 
             ' Boolean.Parse accepts only True or False, ignoring case and surrounding spaces.
             ' Anything else throws.
-            o.Select(Region, Int32.Parse(Type), Double.Parse(Feather), Boolean.Parse(AntiAlias))
+            o.Select(Region, Int32.Parse(Type), Double.Parse(Feather, CultureInfo.InvariantCulture), Boolean.Parse(AntiAlias))
 End If            
             accessor.result = accessor.prev.result
             

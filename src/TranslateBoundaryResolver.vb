@@ -78,15 +78,14 @@ Public Class TranslateBoundaryResolver
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope,
                                   ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            ' Quotes are stripped, then Double.Parse uses the current culture. Under a culture
-            ' with a comma decimal separator, "1.5" reads as 15, and non-numeric text throws
-            ' FormatException.
+            ' Quotes are stripped, then Double.Parse uses the invariant culture, so "1.5" reads
+            ' as 1.5 on every machine, and non-numeric text throws FormatException.
             Dim x As String = ScriptUtils.UndoubleQuotes(accessor.param1)
             Dim y As String = ScriptUtils.UndoubleQuotes(accessor.param2)
             Dim xx As Object = accessor.prev.result.Obj
             ' Both offsets are parsed before the late-bound call, so a bad value throws before the
             ' boundary moves.
-            xx.TranslateBoundary(Double.Parse(x), Double.Parse(y))
+            xx.TranslateBoundary(Double.Parse(x, CultureInfo.InvariantCulture), Double.Parse(y, CultureInfo.InvariantCulture))
 
             ' The previous result is passed on unchanged, so the chain keeps referring to the same
             ' selection.

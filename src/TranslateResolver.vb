@@ -109,14 +109,14 @@ Public Class TranslateResolver
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope,
                                   ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
             ' Offsets arrive as text. Quotes are stripped, and Double.Parse then applies the
-            ' current culture: under a culture with a comma decimal separator, "1.5" becomes 15.
+            ' invariant culture, so "1.5" is 1.5 on every machine.
             ' Text that is not a number throws FormatException before anything moves.
             Dim x As String = ScriptUtils.UndoubleQuotes(accessor.param1)
             Dim y As String = ScriptUtils.UndoubleQuotes(accessor.param2)
             Dim xx As Object = accessor.prev.result.Obj
             ' Late-bound Translate call on an Object. It requires Option Strict Off and raises
             ' MissingMemberException at run time if the object has no matching Translate.
-            xx.Translate(Double.Parse(x), Double.Parse(y))
+            xx.Translate(Double.Parse(x, CultureInfo.InvariantCulture), Double.Parse(y, CultureInfo.InvariantCulture))
 
             ' The same result object is passed on, so after the move the script still refers to
             ' the layer, not to any return value of Translate.
@@ -150,7 +150,7 @@ Public Class TranslateResolver
             Dim xx As Object = accessor.prev.result.Obj
             ' Same parse and late-bound call as the art layer action; only the accepted subject
             ' type differs.
-            xx.Translate(Double.Parse(x), Double.Parse(y))
+            xx.Translate(Double.Parse(x, CultureInfo.InvariantCulture), Double.Parse(y, CultureInfo.InvariantCulture))
 
             accessor.result = accessor.prev.result
             accessor.resolved = True
@@ -182,7 +182,7 @@ Public Class TranslateResolver
             Dim xx As Object = accessor.prev.result.Obj
             ' Same steps for selections. TranslateBoundaryResolver also accepts selections, under
             ' a different rule name, and calls TranslateBoundary instead.
-            xx.Translate(Double.Parse(x), Double.Parse(y))
+            xx.Translate(Double.Parse(x, CultureInfo.InvariantCulture), Double.Parse(y, CultureInfo.InvariantCulture))
 
             accessor.result = accessor.prev.result
             accessor.resolved = True

@@ -43,7 +43,7 @@ Public Class Result
 
     Public ReadOnly Property DoubleVal As Double
         Get
-            Return CDbl(AnyVal)
+            Return Convert.ToDouble(AnyVal, Globalization.CultureInfo.InvariantCulture)
         End Get
     End Property
 

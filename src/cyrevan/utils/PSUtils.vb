@@ -99,19 +99,19 @@ Module PSUtils
                 sbfResult.Append(gpt.Kind)
 
                 sbfResult.Append(","c)
-                sbfResult.Append(gpt.Anchor.x)
+                sbfResult.Append(gpt.Anchor.x.ToString(CultureInfo.InvariantCulture))
                 sbfResult.Append(","c)
-                sbfResult.Append(gpt.Anchor.y)
+                sbfResult.Append(gpt.Anchor.y.ToString(CultureInfo.InvariantCulture))
 
                 sbfResult.Append(","c)
-                sbfResult.Append(gpt.LeftDirection.x)
+                sbfResult.Append(gpt.LeftDirection.x.ToString(CultureInfo.InvariantCulture))
                 sbfResult.Append(","c)
-                sbfResult.Append(gpt.LeftDirection.y)
+                sbfResult.Append(gpt.LeftDirection.y.ToString(CultureInfo.InvariantCulture))
 
                 sbfResult.Append(","c)
-                sbfResult.Append(gpt.RightDirection.x)
+                sbfResult.Append(gpt.RightDirection.x.ToString(CultureInfo.InvariantCulture))
                 sbfResult.Append(","c)
-                sbfResult.Append(gpt.RightDirection.y)
+                sbfResult.Append(gpt.RightDirection.y.ToString(CultureInfo.InvariantCulture))
                 bDlmt = True
             Next gpt
             sbfResult.Append("}"c)

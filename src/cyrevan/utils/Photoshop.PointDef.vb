@@ -9,11 +9,12 @@ Namespace Global.cyrevan.utils
     End Sub
 
     ''' <summary>
-    ''' CDbl converts each argument, so (1, 2.5) gives x 1.0 and y 2.5.
+    ''' Each argument is converted under the invariant culture, so (1, "2.5") gives x 1.0 and
+    ''' y 2.5 on every machine.
     ''' </summary>
     Public Sub New(ByVal a As Object, ByVal b As Object)
-      x = CDbl(a)
-      y = CDbl(b)
+      x = Convert.ToDouble(a, CultureInfo.InvariantCulture)
+      y = Convert.ToDouble(b, CultureInfo.InvariantCulture)
     End Sub
 
     Public Overridable Function Clone() As PointDef
