@@ -63,9 +63,9 @@ Public Class PathPointInfoResolver
     End Sub
 
     Public Overrides Function CanHandle(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Boolean
-      ' Zero, one or three parameters are accepted. Execute builds an object only for zero, and
-      ' the other two counts resolve to Result.Null.
-      Return accessor.Has0Params OrElse accessor.Has1Params OrElse accessor.Has3Params
+      ' Only a call with no parameters is accepted, the one count that Execute builds an
+      ' object for.
+      Return accessor.Has0Params
     End Function
 
     Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
@@ -81,8 +81,8 @@ Public Class PathPointInfoResolver
         End Try
       End If
 
-      ' This ensures the accessor always ends up resolved: a failed create, or a count other
-      ' than zero, gives Result.Null instead of an exception.
+      ' This ensures the accessor always ends up resolved: a failed create gives Result.Null
+      ' instead of an exception.
       If Not (accessor.resolved) Then
         accessor.result = Result.Null
         accessor.resolved = True

@@ -55,9 +55,8 @@ Public Class PathPointResolver
             MyBase.New("noparam", attributes, PhotoshopType.Id, PhotoshopPathPointType.Id)
         End Sub
         Public Overrides Function CanHandle(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Boolean
-            ' Calls with zero, one or three arguments are accepted. Only the zero-argument
-            ' form actually builds an object.
-            If accessor.Has0Params OrElse accessor.Has1Params OrElse accessor.Has3Params Then Return True Else Return False
+            ' Only calls with zero arguments are accepted, the form that builds an object.
+            If accessor.Has0Params Then Return True Else Return False
         End Function
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
             If accessor.Has0Params Then
@@ -73,7 +72,7 @@ Public Class PathPointResolver
                 Catch
                 End Try
             End If
-            ' One- and three-argument calls and failed creation all end here. Each yields
+            ' Failed creation ends here. It yields
             ' Result.Null but still counts as resolved.
             If accessor.resolved = False Then accessor.result = Result.Null : accessor.resolved = True
             Return accessor.result

@@ -62,9 +62,8 @@ Public Class SubPathInfoResolver
     End Sub
 
     Public Overrides Function CanHandle(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Boolean
-      ' Zero, one or three parameters pass here, but only zero creates a SubPathInfo; one or
-      ' three resolve to Result.Null below.
-      Return accessor.Has0Params OrElse accessor.Has1Params OrElse accessor.Has3Params
+      ' Only zero parameters pass here, the one count that creates a SubPathInfo.
+      Return accessor.Has0Params
     End Function
 
     Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
