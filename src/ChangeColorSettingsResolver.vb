@@ -73,12 +73,14 @@ Public Class ChangeColorSettingsResolver
         End Function
 
         ''' <summary>
-        ''' Both arguments are declared as ObjectType but reach the call as strings through CStr. A
-        ''' value CStr cannot convert throws InvalidCastException before the application is touched.
+        ''' Both arguments are declared as ObjectType. Name reaches the call as a string through CStr,
+        ''' and File too unless it is a Result, whose object is passed. A value CStr cannot convert
+        ''' throws InvalidCastException before the application is touched.
         ''' </summary>
         Public Overrides Function Execute(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Object
             Dim name As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
-            Dim file As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param2))
+            Dim file As Object = accessor.param2
+            If TypeOf file Is Result Then file = CType(file, Result).AnyVal Else file = ScriptUtils.UndoubleQuotes(file)
             Dim application As Object = accessor.prev.result.Obj
             ' This call is late bound. If it throws, no result is assigned and resolved is not set
             ' to True here.

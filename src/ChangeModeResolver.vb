@@ -73,11 +73,12 @@ Public Class ChangeModeResolver
 
         ''' <summary>
         ''' DestinationMode is declared as PhotoshopPsChangeModeType yet is converted with CStr, so
-        ''' the document gets a string, not the typed value. Options also arrives as a string.
+        ''' the document gets a string, not the typed value. Options arrives as a string, or as the object of a Result.
         ''' </summary>
         Public Overrides Function Execute(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Object
             Dim destinationmode As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
-            Dim options As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param2))
+            Dim options As Object = accessor.param2
+            If TypeOf options Is Result Then options = CType(options, Result).AnyVal Else options = ScriptUtils.UndoubleQuotes(options)
             Dim document As Object = accessor.prev.result.Obj
             ' This call is late bound on the document object. A failure here throws before result
             ' and resolved are set.

@@ -15,8 +15,8 @@ Public Class DoJavaScriptFileResolver
         ' param3 is ExecutionMode. Keep the Add order unchanged.
         Dim param11 As New ElementResolverParameter("JavaScriptFile", StringType.Id, False)
         action1.Add(param11)
-        ' Declared as ObjectType, yet Execute still reads this value as a string with quotes
-        ' stripped.
+        ' Declared as ObjectType: Execute passes a Result on as its object, and text as a
+        ' string with quotes stripped.
         Dim param12 As New ElementResolverParameter("Arguments", ObjectType.Id, False)
         action1.Add(param12)
         Dim param13 As New ElementResolverParameter("ExecutionMode", ObjectType.Id, False)
@@ -77,10 +77,11 @@ Public Class DoJavaScriptFileResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            ' All three parameters are unquoted before the call, including Arguments and
-            ' ExecutionMode.
+            ' All three text parameters are unquoted before the call, including Arguments and
+            ' ExecutionMode; Arguments from an earlier step passes on its object.
             Dim javaScriptFile As String = ScriptUtils.UndoubleQuotes(accessor.param1)
-            Dim arguments As String = ScriptUtils.UndoubleQuotes(accessor.param2)
+            Dim arguments As Object = accessor.param2
+            If TypeOf arguments Is Result Then arguments = CType(arguments, Result).AnyVal Else arguments = ScriptUtils.UndoubleQuotes(arguments)
             Dim executionMode As String = ScriptUtils.UndoubleQuotes(accessor.param3)
             Dim o As Object = accessor.prev.result.Obj
             ' A late-bound call on the application object. Errors from the application or the

@@ -14,8 +14,8 @@ Public Class DoJavaScriptResolver
         ' and param3 is ExecutionMode. Their Add order matters.
         Dim param11 As New ElementResolverParameter("JavaScriptCode", StringType.Id, False)
         action1.Add(param11)
-        ' Declared as ObjectType, but Execute passes this value on as a string after stripping
-        ' quotes.
+        ' Declared as ObjectType: Execute passes a Result on as its object, and text as a
+        ' string after stripping quotes.
         Dim param12 As New ElementResolverParameter("Arguments", ObjectType.Id, False)
         action1.Add(param12)
         Dim param13 As New ElementResolverParameter("ExecutionMode", ObjectType.Id, False)
@@ -77,7 +77,8 @@ Public Class DoJavaScriptResolver
             ' Only the surrounding quotes are removed. The code text is otherwise passed
             ' through unchanged.
             Dim javaScriptCode As String = ScriptUtils.UndoubleQuotes(accessor.param1)
-            Dim arguments As String = ScriptUtils.UndoubleQuotes(accessor.param2)
+            Dim arguments As Object = accessor.param2
+            If TypeOf arguments Is Result Then arguments = CType(arguments, Result).AnyVal Else arguments = ScriptUtils.UndoubleQuotes(arguments)
             Dim executionMode As String = ScriptUtils.UndoubleQuotes(accessor.param3)
             Dim o As Object = accessor.prev.result.Obj
             ' A late-bound call, resolved at run time. Exceptions from the application or the

@@ -76,11 +76,12 @@ Public Class ExportResolver
             If accessor.Has3Params Then
                 Dim exportIn As String = ScriptUtils.UndoubleQuotes(accessor.param1)
                 Dim exportAs As String = ScriptUtils.UndoubleQuotes(accessor.param2)
-                Dim options As String = ScriptUtils.UndoubleQuotes(accessor.param3)
+                Dim options As Object = accessor.param3
+                If TypeOf options Is Result Then options = CType(options, Result).AnyVal Else options = ScriptUtils.UndoubleQuotes(options)
 
                 Dim document = accessor.prev.result.Obj
                 ' ExportAs must be integer text, or Integer.Parse throws FormatException. Options
-                ' goes through as text.
+                ' goes through as text, or as the object of a Result.
                 document.Export(exportIn, Integer.Parse(exportAs), options)
             ElseIf accessor.Has2Params Then
                 Dim exportIn As String = ScriptUtils.UndoubleQuotes(accessor.param1)

@@ -16,8 +16,8 @@ Public Class MakePDFPresentationResolver
         ' and param3 in Execute, so reordering them here swaps the arguments.
         Dim param_InputFiles As New ElementResolverParameter("InputFiles", ObjectType.Id, False)
         _action.Add(param_InputFiles)
-        ' OutputFile is declared StringType while the other two are ObjectType. All three
-        ' still reach the call as strings after UndoubleQuotes.
+        ' OutputFile is declared StringType while the other two are ObjectType. Text reaches
+        ' the call as a string after UndoubleQuotes; a Result for the other two, as its object.
         Dim param_OutputFile As New ElementResolverParameter("OutputFile", StringType.Id, False)
         _action.Add(param_OutputFile)
         Dim param_Options As New ElementResolverParameter("Options", ObjectType.Id, False)
@@ -69,9 +69,11 @@ Public Class MakePDFPresentationResolver
         End Function
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
 
-            Dim inputfiles As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim inputfiles As Object = accessor.param1
+            If TypeOf inputfiles Is Result Then inputfiles = CType(inputfiles, Result).AnyVal Else inputfiles = ScriptUtils.UndoubleQuotes(inputfiles)
             Dim outputfile As String = ScriptUtils.UndoubleQuotes(accessor.param2)
-            Dim options As String = ScriptUtils.UndoubleQuotes(accessor.param3)
+            Dim options As Object = accessor.param3
+            If TypeOf options Is Result Then options = CType(options, Result).AnyVal Else options = ScriptUtils.UndoubleQuotes(options)
 
             Dim self As Object = accessor.prev.result.Obj
             ' This is a late-bound call on Object, so a target without MakePDFPresentation

@@ -67,11 +67,13 @@ Public Class MakePhotoGalleryResolver
         End Function
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
 
-            ' Each value has its quotes stripped and is passed on as a string, whatever type
-            ' it was declared with.
-            Dim inputfolder As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            ' Each text value has its quotes stripped and is passed on as a string; a Result
+            ' from an earlier step for InputFolder or Options passes on its object.
+            Dim inputfolder As Object = accessor.param1
+            If TypeOf inputfolder Is Result Then inputfolder = CType(inputfolder, Result).AnyVal Else inputfolder = ScriptUtils.UndoubleQuotes(inputfolder)
             Dim outputfolder As String = ScriptUtils.UndoubleQuotes(accessor.param2)
-            Dim options As String = ScriptUtils.UndoubleQuotes(accessor.param3)
+            Dim options As Object = accessor.param3
+            If TypeOf options Is Result Then options = CType(options, Result).AnyVal Else options = ScriptUtils.UndoubleQuotes(options)
 
             Dim self As Object = accessor.prev.result.Obj
             ' This is a late-bound call on Object, so a target without MakePhotoGallery fails

@@ -62,9 +62,10 @@ Public Class MakePhotomergeResolver
         End Function
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
 
-            ' The value is declared ObjectType but is forwarded as a string once its quotes
-            ' are stripped.
-            Dim inputfiles As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            ' The value is declared ObjectType: a Result from an earlier step passes on its
+            ' object, and text is forwarded as a string once its quotes are stripped.
+            Dim inputfiles As Object = accessor.param1
+            If TypeOf inputfiles Is Result Then inputfiles = CType(inputfiles, Result).AnyVal Else inputfiles = ScriptUtils.UndoubleQuotes(inputfiles)
 
             Dim self As Object = accessor.prev.result.Obj
             ' This is a late-bound call on Object, so a target without MakePhotomerge fails at

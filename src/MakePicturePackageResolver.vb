@@ -65,10 +65,12 @@ Public Class MakePicturePackageResolver
         End Function
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
 
-            ' Both values are declared ObjectType but are forwarded as strings once their
-            ' quotes are stripped.
-            Dim inputfiles As String = ScriptUtils.UndoubleQuotes(accessor.param1)
-            Dim options As String = ScriptUtils.UndoubleQuotes(accessor.param2)
+            ' Both values are declared ObjectType: a Result from an earlier step passes on its
+            ' object, and text is forwarded as a string once its quotes are stripped.
+            Dim inputfiles As Object = accessor.param1
+            If TypeOf inputfiles Is Result Then inputfiles = CType(inputfiles, Result).AnyVal Else inputfiles = ScriptUtils.UndoubleQuotes(inputfiles)
+            Dim options As Object = accessor.param2
+            If TypeOf options Is Result Then options = CType(options, Result).AnyVal Else options = ScriptUtils.UndoubleQuotes(options)
 
             Dim self As Object = accessor.prev.result.Obj
             ' This is a late-bound call on Object, so a target without MakePicturePackage

@@ -36,7 +36,8 @@ Public Class OpenResolver
 			Else
 				Dim Document As String = cyrevan.script.common.ScriptUtils.UndoubleQuotes(accessor.param1)
 				' As is a Visual Basic keyword, so the local is bracketed.
-				Dim [As] As String = cyrevan.script.common.ScriptUtils.UndoubleQuotes(accessor.param2)
+				Dim [As] As Object = accessor.param2
+				If TypeOf [As] Is Result Then [As] = CType([As], Result).AnyVal Else [As] = cyrevan.script.common.ScriptUtils.UndoubleQuotes([As])
 				Dim AsSmartObject As String = cyrevan.script.common.ScriptUtils.UndoubleQuotes(accessor.param3)
 				Dim obj As Object = accessor.prev.result.Obj
 				' Late-bound method call. The argument count chosen above decides which
