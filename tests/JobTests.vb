@@ -16,6 +16,17 @@ Public MustInherit Class HostTests
         Photoshop.Application.Reset()
     End Sub
 
+    ''' <summary>Runs the action where a comma is the decimal separator, as on a German machine.</summary>
+    Protected Shared Sub UnderCommaDecimals(action As Action)
+        Dim before = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            action()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = before
+        End Try
+    End Sub
+
     ''' <summary>What the stand-in recorded of the member of this name.</summary>
     Protected Shared Function Calls(name As String) As List(Of RecordedCall)
         Return PhotoshopObject.Recorded.Where(Function(c) c.Name = name).ToList()
@@ -93,6 +104,15 @@ Public Class JobTests
         Assert.Equal("ActiveDocument", resize.Receiver)
         Assert.Equal(New Object() {800.0, 600.0}, resize.Args)
         Assert.Throws(Of FormatException)(Function() host.Run("Photoshop.Start.ActiveDocument.ResizeImage(wide, 600)"))
+
+        ' A script's decimal point means the same on every machine.
+        UnderCommaDecimals(Sub() host.Run("Photoshop.Start.ActiveDocument.ResizeImage(12.5, 600)"))
+        Assert.Equal(New Object() {12.5, 600.0}, Calls("ResizeImage")(1).Args)
+
+        ' A layer from an earlier chain reaches Link as the layer itself.
+        Dim layer = host.Run("Photoshop.Start.ActiveDocument.ArtLayers.Add")
+        host.Run("Photoshop.Start.ActiveDocument.ActiveLayer.Link($3)")
+        Assert.Same(layer.Obj, Calls("Link").Single().Args(0))
     End Sub
 
     <Fact>
@@ -156,5 +176,10 @@ Public Class JobTests
 
         Assert.Same(region, r.Obj)
         Assert.Equal({"[Region]", "{2,1,2,3,4,5,6,2,1,2,3,4,5,6},{2,1,2,3,4,5,6}"}, IO.File.ReadAllLines(file))
+
+        ' A fractional coordinate keeps its point where a comma is the decimal separator.
+        point.Anchor.x = 1.5
+        UnderCommaDecimals(Sub() host.Run("$1.Save(""" & file & """)"))
+        Assert.StartsWith("{2,1.5,2,", IO.File.ReadAllLines(file)(1))
     End Sub
 End Class
