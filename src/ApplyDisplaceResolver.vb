@@ -51,20 +51,20 @@ Public Class ApplyDisplaceResolver
 
 
     Protected Overrides Sub InitializeMetadata()
-        Dim action_artlayer_applygaussianblur = New action_artlayer_applydisplace(ResolverActionAttributes.None)
+        Dim action_artlayer_applydisplace = New action_artlayer_applydisplace(ResolverActionAttributes.None)
         ' The order here matches param1 to param5 in Execute and the argument order of
         ' ApplyDisplace, so change all of them together.
         Dim param1 = New ElementResolverParameter("HorizontalScale", IntegerType.Id, False)
-        action_artlayer_applygaussianblur.Add(param1)
+        action_artlayer_applydisplace.Add(param1)
         Dim param2 = New ElementResolverParameter("VerticalScale", IntegerType.Id, False)
-        action_artlayer_applygaussianblur.Add(param2)
+        action_artlayer_applydisplace.Add(param2)
         Dim param3 = New ElementResolverParameter("DisplacementType", PhotoshopPsDisplacementMapTypeType.Id, False)
-        action_artlayer_applygaussianblur.Add(param3)
+        action_artlayer_applydisplace.Add(param3)
         Dim param4 = New ElementResolverParameter("UndefinedAreas", PhotoshopPsUndefinedAreasType.Id, False)
-        action_artlayer_applygaussianblur.Add(param4)
+        action_artlayer_applydisplace.Add(param4)
         Dim param5 = New ElementResolverParameter("DisplacementMapFile", StringType.Id, False)
-        action_artlayer_applygaussianblur.Add(param5)
-        MyBase._actions.Add(action_artlayer_applygaussianblur)
+        action_artlayer_applydisplace.Add(param5)
+        MyBase._actions.Add(action_artlayer_applydisplace)
     End Sub
 
     Public Overrides ReadOnly Property Name As String

@@ -46,13 +46,13 @@ Public Class ApplyDustAndScratchesResolver
 
 
     Protected Overrides Sub InitializeMetadata()
-        Dim action_artlayer_applygaussianblur = New action_artlayer_applydustandscratches(ResolverActionAttributes.None)
+        Dim action_artlayer_applydustandscratches = New action_artlayer_applydustandscratches(ResolverActionAttributes.None)
         ' Radius must stay first and Threshold second, matching param1 and param2 in Execute.
         Dim param1 = New ElementResolverParameter("Radius", IntegerType.Id, False)
-        action_artlayer_applygaussianblur.Add(param1)
+        action_artlayer_applydustandscratches.Add(param1)
         Dim param2 = New ElementResolverParameter("Threshold", IntegerType.Id, False)
-        action_artlayer_applygaussianblur.Add(param2)
-        MyBase._actions.Add(action_artlayer_applygaussianblur)
+        action_artlayer_applydustandscratches.Add(param2)
+        MyBase._actions.Add(action_artlayer_applydustandscratches)
     End Sub
 
     Public Overrides ReadOnly Property Name As String

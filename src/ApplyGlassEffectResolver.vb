@@ -50,22 +50,22 @@ Public Class ApplyGlassEffectResolver
 
 
     Protected Overrides Sub InitializeMetadata()
-        Dim action_artlayer_applygaussianblur = New action_artlayer_applyglasseffect(ResolverActionAttributes.None)
+        Dim action_artlayer_applyglasseffect = New action_artlayer_applyglasseffect(ResolverActionAttributes.None)
         ' Distortion, Smoothness, Scaling, Invert, Texture and TextureFile map by position to
         ' param1 to param6 and to the argument order in Execute.
         Dim param1 = New ElementResolverParameter("Distortion", IntegerType.Id, False)
-        action_artlayer_applygaussianblur.Add(param1)
+        action_artlayer_applyglasseffect.Add(param1)
         Dim param2 = New ElementResolverParameter("Smoothness", IntegerType.Id, False)
-        action_artlayer_applygaussianblur.Add(param2)
+        action_artlayer_applyglasseffect.Add(param2)
         Dim param3 = New ElementResolverParameter("Scaling", IntegerType.Id, False)
-        action_artlayer_applygaussianblur.Add(param3)
+        action_artlayer_applyglasseffect.Add(param3)
         Dim param4 = New ElementResolverParameter("Invert", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param4)
+        action_artlayer_applyglasseffect.Add(param4)
         Dim param5 = New ElementResolverParameter("Texture", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param5)
+        action_artlayer_applyglasseffect.Add(param5)
         Dim param6 = New ElementResolverParameter("TextureFile", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param6)
-        MyBase._actions.Add(action_artlayer_applygaussianblur)
+        action_artlayer_applyglasseffect.Add(param6)
+        MyBase._actions.Add(action_artlayer_applyglasseffect)
     End Sub
 
     Public Overrides ReadOnly Property Name As String

@@ -45,10 +45,10 @@ Public Class ApplyHighPassResolver
 
 
     Protected Overrides Sub InitializeMetadata()
-        Dim action_artlayer_applygaussianblur = New action_artlayer_applyhighpass(ResolverActionAttributes.None)
+        Dim action_artlayer_applyhighpass = New action_artlayer_applyhighpass(ResolverActionAttributes.None)
         Dim param1 = New ElementResolverParameter("Radius", DoubleType.Id, False)
-        action_artlayer_applygaussianblur.Add(param1)
-        MyBase._actions.Add(action_artlayer_applygaussianblur)
+        action_artlayer_applyhighpass.Add(param1)
+        MyBase._actions.Add(action_artlayer_applyhighpass)
     End Sub
 
     Public Overrides ReadOnly Property Name As String

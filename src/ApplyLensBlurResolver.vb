@@ -58,36 +58,36 @@ Public Class ApplyLensBlurResolver
 
 
     Protected Overrides Sub InitializeMetadata()
-        Dim action_artlayer_applygaussianblur = New action_artlayer_applylensblur(ResolverActionAttributes.None)
+        Dim action_artlayer_applylensblur = New action_artlayer_applylensblur(ResolverActionAttributes.None)
         ' Source through Monochromatic map by position to param1 to param12 in Execute and to
         ' the arguments of ApplyLensBlur.
         Dim param1 = New ElementResolverParameter("Source", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param1)
+        action_artlayer_applylensblur.Add(param1)
         Dim param2 = New ElementResolverParameter("FocalDistance", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param2)
+        action_artlayer_applylensblur.Add(param2)
         Dim param3 = New ElementResolverParameter("InvertDepthMap", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param3)
+        action_artlayer_applylensblur.Add(param3)
         Dim param4 = New ElementResolverParameter("Shape", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param4)
+        action_artlayer_applylensblur.Add(param4)
         Dim param5 = New ElementResolverParameter("Radius", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param5)
+        action_artlayer_applylensblur.Add(param5)
         Dim param6 = New ElementResolverParameter("BladeCurvature", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param6)
+        action_artlayer_applylensblur.Add(param6)
         Dim param7 = New ElementResolverParameter("Rotation", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param7)
+        action_artlayer_applylensblur.Add(param7)
         Dim param8 = New ElementResolverParameter("Brightness", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param8)
+        action_artlayer_applylensblur.Add(param8)
         Dim param9 = New ElementResolverParameter("Threshold", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param9)
+        action_artlayer_applylensblur.Add(param9)
         ' Amount, Distribution and Monochromatic sit at positions ten to twelve, so inserting
         ' a parameter earlier shifts every later value.
         Dim param10 = New ElementResolverParameter("Amount", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param10)
+        action_artlayer_applylensblur.Add(param10)
         Dim param11 = New ElementResolverParameter("Distribution", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param11)
+        action_artlayer_applylensblur.Add(param11)
         Dim param12 = New ElementResolverParameter("Monochromatic", ObjectType.Id, False)
-        action_artlayer_applygaussianblur.Add(param12)
-        MyBase._actions.Add(action_artlayer_applygaussianblur)
+        action_artlayer_applylensblur.Add(param12)
+        MyBase._actions.Add(action_artlayer_applylensblur)
     End Sub
 
     Public Overrides ReadOnly Property Name As String
