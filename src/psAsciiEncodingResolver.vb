@@ -70,7 +70,7 @@ Public Class psAsciiEncodingResolver
             Dim resultValue As Result
 
             ' Always 3; psBinaryEncoding returns 1.
-            resultValue = IntegerType.Result(CObj(3))
+            resultValue = IntegerType.Result(3)
 
             ' The result is stored before resolved is raised, so the flag never marks an
             ' accessor without a value.

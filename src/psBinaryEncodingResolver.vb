@@ -68,7 +68,7 @@ Public Class psBinaryEncodingResolver
             Dim resultValue As Result
 
             ' Always 1; psAsciiEncoding in the same group returns 3.
-            resultValue = IntegerType.Result(CObj(1))
+            resultValue = IntegerType.Result(1)
 
             ' The value is set first, then resolved, then it is returned from the accessor, so
             ' the flag never marks a missing result.

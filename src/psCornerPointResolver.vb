@@ -69,7 +69,7 @@ Public Class psCornerPointResolver
             Dim resultValue As Result
 
             ' Always 2; psSmoothPoint returns 1, so the two point kinds stay distinct.
-            resultValue = IntegerType.Result(CObj(2))
+            resultValue = IntegerType.Result(2)
 
             ' The value is stored before resolved is raised.
             accessor.result = (resultValue)

@@ -69,7 +69,7 @@ Public Class psEightBitTIFFResolver
 
             ' Always 3; the group's other members return 2 and 1, so the three values stay
             ' distinct.
-            resultValue = IntegerType.Result(CObj(3))
+            resultValue = IntegerType.Result(3)
 
             ' The result is set before resolved, then returned from the accessor.
             accessor.result = (resultValue)

@@ -68,7 +68,7 @@ Public Class psMonochromeTIFFResolver
             Dim resultValue As Result
 
             ' Always 2, between psNoPreview's 1 and psEightBitTIFF's 3.
-            resultValue = IntegerType.Result(CObj(2))
+            resultValue = IntegerType.Result(2)
 
             ' Stored before resolved is set, so the flag never marks an accessor without a
             ' value.

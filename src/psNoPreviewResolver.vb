@@ -69,7 +69,7 @@ Public Class psNoPreviewResolver
             Dim resultValue As Result
 
             ' Always 1; the other preview constants return 2 and 3.
-            resultValue = IntegerType.Result(CObj(1))
+            resultValue = IntegerType.Result(1)
 
             ' The result is stored, then resolved is raised, then the result is returned from
             ' the accessor.

@@ -68,7 +68,7 @@ Public Class psPolarToRectangularResolver
             Dim resultValue As Result
 
             ' Always 2; psRectangularToPolar returns 1, so the two directions stay distinct.
-            resultValue = IntegerType.Result(CObj(2))
+            resultValue = IntegerType.Result(2)
 
             ' The result is set before resolved is raised, then returned from the accessor.
             accessor.result = (resultValue)

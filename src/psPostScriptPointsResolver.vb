@@ -69,7 +69,7 @@ Public Class psPostScriptPointsResolver
             Dim resultValue As Result
 
             ' Always 1; psTraditionalPoints returns 2 in the same group.
-            resultValue = IntegerType.Result(CObj(1))
+            resultValue = IntegerType.Result(1)
 
             ' The result is assigned first, then resolved is set, then the result is returned
             ' from the accessor.

@@ -69,7 +69,7 @@ Public Class psRectangularToPolarResolver
             Dim resultValue As Result
 
             ' Always 1; psPolarToRectangular returns 2.
-            resultValue = IntegerType.Result(CObj(1))
+            resultValue = IntegerType.Result(1)
 
             ' The value is stored before resolved, so the flag never marks an accessor lacking
             ' a result.

@@ -68,7 +68,7 @@ Public Class psSmoothPointResolver
             Dim resultValue As Result
 
             ' Always 1; psCornerPoint in the same group returns 2.
-            resultValue = IntegerType.Result(CObj(1))
+            resultValue = IntegerType.Result(1)
 
             ' The result goes in before resolved is raised, so the flag never marks an empty
             ' accessor.

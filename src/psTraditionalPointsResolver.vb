@@ -68,7 +68,7 @@ Public Class psTraditionalPointsResolver
             Dim resultValue As Result
 
             ' Always 2, against 1 for psPostScriptPoints.
-            resultValue = IntegerType.Result(CObj(2))
+            resultValue = IntegerType.Result(2)
 
             ' The value is set before resolved, so the flag never marks an accessor lacking a
             ' result.

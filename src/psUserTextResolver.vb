@@ -69,7 +69,7 @@ Public Class psUserTextResolver
             Dim resultValue As Result
 
             ' A fixed value of 2, the same boxed number on every call.
-            resultValue = IntegerType.Result(CObj(2))
+            resultValue = IntegerType.Result(2)
 
             ' The result is stored before resolved is set, so the flag never marks an accessor
             ' without a value.
