@@ -107,7 +107,7 @@ Public Class RGBColorResolver
                 End Try
             End If
 
-            ' Every path resolves: failures and unmatched argument counts yield Result.Null, so
+            ' Every path resolves: a failed creation yields Result.Null, so
             ' the chain is never left unresolved.
             If Not accessor.resolved Then
                 accessor.result = Result.Null
