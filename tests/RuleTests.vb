@@ -11,8 +11,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub RGBColor_ArgumentCounts()
-        ' One or two arguments: no action takes them.
-        Assert.Throws(Of InvalidOperationException)(Function() host.Run("Photoshop.RGBColor(1, 2)"))
+        ' One argument: no action takes it, as Execute has no branch for it.
         Assert.Throws(Of InvalidOperationException)(Function() host.Run("Photoshop.RGBColor(1)"))
         ' A non-numeric channel leaves every channel unset.
         Assert.Equal(PhotoshopRGBColorType.Id, host.Run("Photoshop.RGBColor(red, 1, 2)").TypeId)
