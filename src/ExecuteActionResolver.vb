@@ -88,11 +88,9 @@ Public Class ExecuteActionResolver
 
             Dim app = accessor.prev.result.Obj
             Dim dialogs As Object = Integer.Parse(displayDialogs)
-            app.ExecuteAction(Integer.Parse(eventID), descriptor, dialogs)
-
-            ' The value returned by ExecuteAction is discarded. The application result passes on
-            ' unchanged, so further application calls can chain on it.
-            accessor.result = accessor.prev.result
+            ' ExecuteAction returns the action's result descriptor, which becomes this step's
+            ' result, as ResultTypeIds declares.
+            accessor.result = PhotoshopActionDescriptorType.Result(app.ExecuteAction(Integer.Parse(eventID), descriptor, dialogs))
             accessor.resolved = True
             Return accessor.result
         End Function
