@@ -68,9 +68,10 @@ Public Class AutoCountResolver
             Return False
         End Function
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            ' Both arguments go through CStr and UndoubleQuotes and are handed to AutoCount as
-            ' strings, in that same order.
-            Dim val_Channel As String = UndoubleQuotes(CStr(accessor.param1))
+            ' A channel from an earlier step is unwrapped from its Result; plain text goes through
+            ' UndoubleQuotes, as Threshold does. Both are handed to AutoCount in that order.
+            Dim val_Channel As Object = accessor.param1
+            If TypeOf val_Channel Is Result Then val_Channel = CType(val_Channel, Result).AnyVal Else val_Channel = UndoubleQuotes(val_Channel)
             Dim val_Threshold As String = UndoubleQuotes(CStr(accessor.param2))
             Dim s = accessor.prev.result.Obj
             ' Acts on the document in the editor and returns nothing, so the result is Empty.

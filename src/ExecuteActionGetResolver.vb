@@ -69,9 +69,10 @@ Public Class ExecuteActionGetResolver
         End Function
 
         Public Overrides Function Execute(resolver As IElementResolver, scope As Scope, context As ElementContext, accessor As ElementAccessor) As Object
-            ' The reference is converted with CStr and passed through ScriptUtils.UndoubleQuotes,
-            ' so it reaches ExecuteActionGet as a String.
-            Dim reference As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
+            ' A reference built by an earlier step arrives wrapped in a Result, and the call needs
+            ' the reference object itself. Plain text is still unquoted.
+            Dim reference As Object = accessor.param1
+            If TypeOf reference Is Result Then reference = CType(reference, Result).AnyVal Else reference = ScriptUtils.UndoubleQuotes(reference)
             Dim target As Object = accessor.prev.result.Obj
             ' This is a late-bound call on the application object. A target without
             ' ExecuteActionGet throws MissingMemberException at run time.

@@ -37,14 +37,14 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         ''' <summary>
-        ''' Looks up the position of the named item in the art layers collection and wraps it as an
+        ''' Looks up the position of the given item in the art layers collection and wraps it as an
         ''' integer result.
         ''' </summary>
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            ' The script text for the item is passed through ScriptUtils.UndoubleQuotes first.
-            ' Index receives the text as that helper returns it, not the raw token from the
-            ' script.
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            ' An item from an earlier step arrives wrapped in a Result, and Index receives the
+            ' item itself. Plain script text is passed through ScriptUtils.UndoubleQuotes first.
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             ' Index is called on whatever object the previous step produced. The collection type
             ' check in CanHandle is the only thing making this call expected to work here. If
@@ -80,7 +80,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)
@@ -109,7 +110,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)
@@ -138,7 +140,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)
@@ -167,7 +170,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)
@@ -196,7 +200,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)
@@ -225,7 +230,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)
@@ -254,7 +260,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)
@@ -283,7 +290,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)
@@ -312,7 +320,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)
@@ -341,7 +350,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)
@@ -370,7 +380,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)
@@ -399,7 +410,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)
@@ -428,7 +440,8 @@ Public Class IndexResolver : Inherits AbstractPhotoshopResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim param1 As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim param1 As Object = accessor.param1
+            If TypeOf param1 Is Result Then param1 = CType(param1, Result).AnyVal Else param1 = ScriptUtils.UndoubleQuotes(param1)
             Dim objvalue = accessor.prev.result.Obj
             Dim out = objvalue.Index(param1)
             accessor.result = IntegerType.Result(out)

@@ -81,9 +81,10 @@ Public Class IsEqualResolver
         End Function
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            ' The first parameter is read as a string and passed through UndoubleQuotes before the
-            ' subject compares against it.
-            Dim otherDesc As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
+            ' A descriptor from an earlier step is unwrapped from its Result before the subject
+            ' compares against it; plain text is passed through UndoubleQuotes.
+            Dim otherDesc As Object = accessor.param1
+            If TypeOf otherDesc Is Result Then otherDesc = CType(otherDesc, Result).AnyVal Else otherDesc = ScriptUtils.UndoubleQuotes(otherDesc)
             Dim _subject = accessor.prev.result.Obj
             Dim value = _subject.IsEqual(otherDesc)
             accessor.result = BooleanType.Result(value)
@@ -108,7 +109,8 @@ Public Class IsEqualResolver
 
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
             ' Same steps as the descriptor action; only the accepted subject type differs.
-            Dim otherDesc As String = ScriptUtils.UndoubleQuotes(CStr(accessor.param1))
+            Dim otherDesc As Object = accessor.param1
+            If TypeOf otherDesc Is Result Then otherDesc = CType(otherDesc, Result).AnyVal Else otherDesc = ScriptUtils.UndoubleQuotes(otherDesc)
             Dim _subject = accessor.prev.result.Obj
             Dim value = _subject.IsEqual(otherDesc)
             accessor.result = BooleanType.Result(value)

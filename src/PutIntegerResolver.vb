@@ -136,12 +136,13 @@ Public Class PutListResolver
 
     Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
       Dim key As String = ScriptUtils.UndoubleQuotes(accessor.param1)
-      Dim value As String = ScriptUtils.UndoubleQuotes(accessor.param2)
+      Dim value As Object = accessor.param2
+      If TypeOf value Is Result Then value = CType(value, Result).AnyVal Else value = ScriptUtils.UndoubleQuotes(value)
 
       Dim obj As Object = accessor.prev.result.Obj
 
-      ' Key and value go to PutList as unquoted strings without parsing, so any conversion
-      ' happens in the late-bound COM call.
+      ' Key goes to PutList as unquoted text without parsing, so its conversion happens in the
+      ' late-bound COM call. A list from an earlier step goes as the list itself.
       obj.PutList(key, value)
 
       ' This step resolves to an empty result, and the descriptor is not handed on to the next
@@ -166,11 +167,12 @@ Public Class PutListResolver
     End Function
 
     Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-      Dim value As String = ScriptUtils.UndoubleQuotes(accessor.param1)
+      Dim value As Object = accessor.param1
+      If TypeOf value Is Result Then value = CType(value, Result).AnyVal Else value = ScriptUtils.UndoubleQuotes(value)
 
       Dim obj As Object = accessor.prev.result.Obj
 
-      ' The unquoted value is passed as it stands, and the list is not handed on.
+      ' The value is passed as it stands, and the list is not handed on.
       obj.PutList(value)
 
       accessor.result = EmptyType.Result()

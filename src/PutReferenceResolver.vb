@@ -123,11 +123,12 @@ Public Class PutReferenceResolver
 
 		Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
 
-			Dim valueName As String
+			Dim valueName As Object
 
-			' The list form passes the quote-stripped text directly, with no Result
-			' unwrapping.
-			valueName = ScriptUtils.UndoubleQuotes(accessor.param1)
+			' A Result is unwrapped to its AnyVal, as in the descriptor form; plain text is
+			' still unquoted.
+			valueName = accessor.param1
+			If TypeOf valueName Is Result Then valueName = DirectCast(valueName, Result).AnyVal Else valueName = ScriptUtils.UndoubleQuotes(valueName)
 			Dim subject As Object = accessor.prev.result.Obj
 			' This is a late-bound call to the single-argument overload on the list.
 			subject.PutReference(valueName)

@@ -84,10 +84,11 @@ Public Class StoreResolver
         ''' compile time.
         ''' </summary>
         Public Overrides Function Execute(ByVal resolver As IElementResolver, ByVal scope As Scope, ByVal context As ElementContext, ByVal accessor As ElementAccessor) As Object
-            Dim sparam1 As String
-            ' Surrounding double quotes are stripped so that the bare text, not the quoted
-            ' script token, reaches the COM call.
-            sparam1 = ScriptUtils.UndoubleQuotes(accessor.param1)
+            Dim sparam1 As Object
+            ' A channel from an earlier step is unwrapped from its Result. From plain text the
+            ' surrounding double quotes are stripped, so the bare text reaches the COM call.
+            sparam1 = accessor.param1
+            If TypeOf sparam1 Is Result Then sparam1 = CType(sparam1, Result).AnyVal Else sparam1 = ScriptUtils.UndoubleQuotes(sparam1)
             Dim sparam2 As String
             sparam2 = ScriptUtils.UndoubleQuotes(accessor.param2)
             Dim psobj As Object

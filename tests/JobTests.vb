@@ -113,6 +113,15 @@ Public Class JobTests
         Dim layer = host.Run("Photoshop.Start.ActiveDocument.ArtLayers.Add")
         host.Run("Photoshop.Start.ActiveDocument.ActiveLayer.Link($3)")
         Assert.Same(layer.Obj, Calls("Link").Single().Args(0))
+
+        ' So does a channel to Index, AutoCount and Store.
+        Dim channel = host.Run("Photoshop.Start.ActiveDocument.Channels.Add")
+        host.Run("Photoshop.Start.ActiveDocument.Channels.Index($5)")
+        host.Run("Photoshop.Start.ActiveDocument.AutoCount($5, 5)")
+        host.Run("Photoshop.Start.ActiveDocument.Selection.Store($5, 1)")
+        For Each name In {"Index", "AutoCount", "Store"}
+            Assert.Same(channel.Obj, Calls(name).Single().Args(0))
+        Next
     End Sub
 
     <Fact>
@@ -151,13 +160,28 @@ Public Class JobTests
     Public Sub ActionManager_HandsTheDescriptorToTheApplication()
         Dim descriptor = host.Run("Photoshop.ActionDescriptor")
         host.Run("$1.PutString(1, ""x"")")
-        host.Run("Photoshop.Start.ExecuteAction(5, $1, 3)")
+        Dim executed = host.Run("Photoshop.Start.ExecuteAction(5, $1, 3)")
 
         Assert.Equal("ActionDescriptor.PutString(1, x)", Calls("PutString").Single().ToString())
         Dim execute = Calls("ExecuteAction").Single()
         Assert.Equal(5, execute.Args(0))
         Assert.Same(descriptor.Obj, execute.Args(1))
         Assert.Equal(3, execute.Args(2))
+        ' The step gives the action's result descriptor, not the application.
+        Assert.Equal(PhotoshopActionDescriptorType.Id, executed.TypeId)
+
+        ' A reference, list or descriptor from an earlier chain reaches the editor as itself.
+        Dim reference = host.Run("Photoshop.ActionReference")
+        Dim list = host.Run("Photoshop.ActionList")
+        host.Run("$5.PutReference($4)")
+        host.Run("Photoshop.Start.ExecuteActionGet($4)")
+        host.Run("$1.PutList(2, $5)")
+        host.Run("$5.PutList($5)")
+        host.Run("$1.IsEqual($1)")
+        Assert.Same(reference.Obj, Calls("PutReference").Single().Args(0))
+        Assert.Same(reference.Obj, Calls("ExecuteActionGet").Single().Args(0))
+        Assert.Equal({list.Obj, list.Obj}, Calls("PutList").Select(Function(c) c.Args.Last()))
+        Assert.Same(descriptor.Obj, Calls("IsEqual").Single().Args(0))
     End Sub
 
     <Fact>
